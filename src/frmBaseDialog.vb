@@ -88,6 +88,7 @@ Public Class frmBaseDialog
         With btnDialogNextStep
             .Visible = False
             .Text = "Weiter >"
+            .Enabled = True
         End With
 
         With btnDialogComplete

@@ -1,4 +1,3 @@
-Imports daldatro.tortefen.dataloading.classClientDataLoader.EvaluateResultHandler
 Imports daldatro.tortefen.dataloading.classClientDataLoader
 Imports daldatro.tortefen.dataloading
 Imports daldatro.library.winforms

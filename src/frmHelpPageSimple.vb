@@ -116,7 +116,7 @@ Public Class frmHelpPageSimple
         Dim objPrintDlg As New PrintDialog
         objPrintDlg.Document = CType(objDoc, PrintDocument)
         ' Nothing prints when the print dialog is cancelled.
-        If objPrintDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If objPrintDlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             objPrintDlg.Document.Print()
         End If
     End Sub

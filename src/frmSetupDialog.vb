@@ -423,6 +423,7 @@ Public Class frmSetupDialog
 
                 'preselect the reject option to avoid accidently acceptions
                 Me.radioOption2.Checked = True
+                Me.btnDialogNextStep.Enabled = False
 
                 Me.btnDialogCancel.Visible = True
                 Me.btnDialogPreviousStep.Visible = True
@@ -1154,7 +1155,7 @@ Public Class frmSetupDialog
                         sSubKey = sRegPath & "\" & sSubKey
 
                         'check if key of sub key "displayname" is filled properly
-                        If (daldatro.library.windows.classRegistry.existsValue(sSubKey, "DisplayName") = True AndAlso Text.RegularExpressions.Regex.Match(daldatro.library.windows.classRegistry.getStringValue(sSubKey, "DisplayName"), "^" & daldatro.tortefen.settings.classBaseData.ProgName & " [0-9]+", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success) Then
+                        If (daldatro.library.windows.classRegistry.existsValue(sSubKey, "DisplayName") = True AndAlso System.Text.RegularExpressions.Regex.Match(daldatro.library.windows.classRegistry.getStringValue(sSubKey, "DisplayName"), "^" & daldatro.tortefen.settings.classBaseData.ProgName & " [0-9]+", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success) Then
                             'sub key seem to be valid: stop searching regsitry for others uninstall entry
                             _sRegistryPath = sSubKey
 
@@ -1174,7 +1175,7 @@ Public Class frmSetupDialog
                         sSubKey = sRegPath & "\" & sSubKey
 
                         'check if key of sub key "displayname" is filled properly
-                        If (daldatro.library.windows.classRegistry.existsValue(sSubKey, "DisplayName") = True AndAlso Text.RegularExpressions.Regex.Match(daldatro.library.windows.classRegistry.getStringValue(sSubKey, "DisplayName"), "^" & daldatro.tortefen.settings.classBaseData.ProgName & " [0-9]+", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success) Then
+                        If (daldatro.library.windows.classRegistry.existsValue(sSubKey, "DisplayName") = True AndAlso System.Text.RegularExpressions.Regex.Match(daldatro.library.windows.classRegistry.getStringValue(sSubKey, "DisplayName"), "^" & daldatro.tortefen.settings.classBaseData.ProgName & " [0-9]+", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success) Then
                             'sub key seem to be valid: stop searching regsitry for others uninstall entry
                             _sRegistryPath = sSubKey
 

@@ -55,7 +55,7 @@ Namespace library.crypto
         '@Description("Converts a decimal id to a hexadecimal one.") _
         '@FunctionType("private") _
         '@IsOverloaded("0") _
-        Protected Function convertDecIDtoHexID(ushDecID As UShort) As String
+        Protected Shared Function convertDecIDtoHexID(ushDecID As UShort) As String
 
             convertDecIDtoHexID = convertNumberingSystem(CStr(ushDecID), enumMathNotationPositionalSystems.mnps10_decimal, enumMathNotationPositionalSystems.mnps16_hexadecimal, 0)
         End Function
@@ -63,7 +63,7 @@ Namespace library.crypto
         '@Description("Converts a hexadecimal id to a decimal one.") _
         '@FunctionType("private") _
         '@IsOverloaded("0") _
-        Protected Function convertHexIDtoDecID(ushHexID As String) As UShort
+        Protected Shared Function convertHexIDtoDecID(ushHexID As String) As UShort
 
             Dim u As UShort
             Dim s As String

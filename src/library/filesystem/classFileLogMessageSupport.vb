@@ -14,6 +14,8 @@ Imports daldatro.library.application
 
 Namespace library.filesystem
 
+    Public Delegate Sub delegateLogMessage(objLowestDebugModeForOutput As enumDebugModes, byPriority As Byte, sMessage As String, byLevel As Byte, iLineStyle As classLogFile.enumLogFileLineStyles)
+
     '@Description("standard set for message out") _
     '@ModuleType("public") _
     Public Structure structLogMessageDelegates

@@ -12,9 +12,9 @@ Public Class classLogicalOperation
         ' For example, "101" and "11" become "101" and "011".
         iLen = Len(sValue1) - Len(sValue2)
         If iLen > 0 Then
-            sValue2 = New String("0", Math.Abs(iLen)) & sValue2
+            sValue2 = New String("0", System.Math.Abs(iLen)) & sValue2
         ElseIf iLen < 0 Then
-            sValue1 = New String("0", Math.Abs(iLen)) & sValue1
+            sValue1 = New String("0", System.Math.Abs(iLen)) & sValue1
         End If
 
         sOperation = UCase(Trim(sOperation))

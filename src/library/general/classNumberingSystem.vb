@@ -90,7 +90,7 @@ Public Class classNumberingSystem
                 intTemp = intTemp / iNumberingSystemOut
                 intCntLoop = Fix(intTemp)
                 dblReskDez = (intTemp - intCntLoop) * iNumberingSystemOut
-                sNumberOnlyChar(iLoop) = CStr(Math.Round(dblReskDez, 0))
+                sNumberOnlyChar(iLoop) = CStr(System.Math.Round(dblReskDez, 0))
                 intTemp = intCntLoop
             Loop While intTemp <> 0
 

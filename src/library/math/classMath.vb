@@ -7,6 +7,11 @@ Namespace library.math
 ''' </summary>
 Public Class classMath
 
+    Public Enum enumMathNotationPositionalSystems As Byte
+        mnps10_decimal = 10
+        mnps16_hexadecimal = 16
+    End Enum
+
 #Region "Statische Funktionen"
 
     ''' <summary>

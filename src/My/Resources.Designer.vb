@@ -1,0 +1,29 @@
+Option Strict On
+Option Explicit On
+
+Namespace My.Resources
+
+    ''' <summary>
+    ''' Strongly typed access to the resources in My/Resources.resx.
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("daldatro.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property screenshot_systemtray_Win7() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("screenshot_systemtray_Win7"), System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace

@@ -1,0 +1,28 @@
+Public Class WizardNavigationTests
+
+    <Fact>
+    Public Sub WalksFromWelcomeOverTheLicenceToTheFolderPage()
+        Using objWizard As New WizardHelper()
+            Assert.StartsWith("Willkommen zum ra-connect", objWizard.Title)
+            Dim btnNext As Button = objWizard.Find(Of Button)("btnDialogNextStep")
+
+            objWizard.Click("btnDialogNextStep")
+            Assert.Equal("Lizenzvereinbarung", objWizard.Title)
+            Assert.Contains("ra-connect", objWizard.Find(Of Label)("lbLicencetext").Text)
+            Assert.True(objWizard.Find(Of RadioButton)("radioOption2").Checked)
+            Assert.False(btnNext.Enabled)
+
+            ' Back after rejecting leaves Next on the Welcome page usable
+            objWizard.Click("btnDialogPreviousStep")
+            Assert.True(btnNext.Enabled)
+            objWizard.Click("btnDialogNextStep")
+            Assert.False(btnNext.Enabled)
+
+            objWizard.Find(Of RadioButton)("radioOption1").Checked = True
+            Assert.True(btnNext.Enabled)
+            objWizard.Click("btnDialogNextStep")
+            Assert.Equal("Ziel-Ordner wählen", objWizard.Title)
+        End Using
+    End Sub
+
+End Class
