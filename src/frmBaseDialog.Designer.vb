@@ -125,6 +125,7 @@ Partial Class frmBaseDialog
         Me.flowlpMainButtonsRight.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.flowlpMainButtonsRight.AutoSize = True
         Me.flowlpMainButtonsRight.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.flowlpMainButtonsRight.WrapContents = False
         Me.flowlpMainButtonsRight.Controls.Add(Me.btnDialogSkipStep)
         Me.flowlpMainButtonsRight.Controls.Add(Me.btnDialogRetryStep)
         Me.flowlpMainButtonsRight.Controls.Add(Me.btnDialogPreviousStep)

@@ -13,7 +13,12 @@ Friend Class WizardHelper
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly _objTimer As New Timer With {.Interval = 100}
 
-    Public Sub New()
+    ''' <summary>Opens the wizard; with bFreshMachine, no earlier installation is left in the registry.</summary>
+    Public Sub New(Optional bFreshMachine As Boolean = True)
+        If bFreshMachine Then
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\daldatro", False)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Uninstall\ra-connect", False)
+        End If
         Form = New frmSetupDialog()
         Form.Show()
         Application.DoEvents()
@@ -27,6 +32,10 @@ Friend Class WizardHelper
             If objForm.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(objForm)))
                 objForm.DialogResult = DialogResult.OK
+            ElseIf TypeOf objForm Is frmClientDataLoader AndAlso objForm.Controls.Find("btnOK", True)(0).Visible Then
+                ' a failed load waits for OK in the loader
+                Messages.Add(objForm.Controls.Find("lbStatus", True)(0).Text)
+                CType(objForm.Controls.Find("btnOK", True)(0), Button).PerformClick()
             End If
         Next
     End Sub
@@ -38,6 +47,27 @@ Friend Class WizardHelper
     Public Sub Click(sButton As String)
         Find(Of Button)(sButton).PerformClick()
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>From the Welcome page over the accepted licence to the folder page.</summary>
+    Public Sub goToFolderPage()
+        Click("btnDialogNextStep")
+        Find(Of RadioButton)("radioOption1").Checked = True
+        Click("btnDialogNextStep")
+    End Sub
+
+    ''' <summary>Chooses the folder and runs the install step (Next on the folder page).</summary>
+    Public Sub install(sInstallPath As String)
+        goToFolderPage()
+        Find(Of TextBox)("txtInstallPath").Text = sInstallPath
+        Click("btnDialogNextStep")
+    End Sub
+
+    ''' <summary>Enters the credentials on the credentials page and presses the given button.</summary>
+    Public Sub logIn(sUser As String, sPassword As String, Optional sButton As String = "btnDialogNextStep")
+        Find(Of TextBox)("txtUserName").Text = sUser
+        Find(Of MaskedTextBox)("mtxtUserPassword").Text = sPassword
+        Click(sButton)
     End Sub
 
     Public ReadOnly Property Title As String

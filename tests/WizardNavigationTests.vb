@@ -20,6 +20,9 @@ Public Class WizardNavigationTests
 
             objWizard.Find(Of RadioButton)("radioOption1").Checked = True
             Assert.True(btnNext.Enabled)
+            ' Back and Next stand side by side, both inside their panel
+            Assert.Equal(objWizard.Find(Of Button)("btnDialogPreviousStep").Top, btnNext.Top)
+            Assert.True(btnNext.Right <= btnNext.Parent.ClientSize.Width)
             objWizard.Click("btnDialogNextStep")
             Assert.Equal("Ziel-Ordner wählen", objWizard.Title)
         End Using

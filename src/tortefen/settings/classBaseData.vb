@@ -29,10 +29,10 @@ Public Class classBaseData
     ''' </summary>
     Public Shared Function getUsedFiles() As List(Of classUsedFile)
         Return New List(Of classUsedFile) From {
-            New classUsedFile(ExecFileProgram, "6a5c35ce1aa3e3d3b9cf8dc52a4ef1f92cfd9a1d"),
-            New classUsedFile(ExecFileGo, "6a5c35ce1aa3e3d3b9cf8dc52a4ef1f92cfd9a1d"),
-            New classUsedFile(ExecFileUninstaller, "6a5c35ce1aa3e3d3b9cf8dc52a4ef1f92cfd9a1d"),
-            New classUsedFile("daldatro.library.dll", "6a5c35ce1aa3e3d3b9cf8dc52a4ef1f92cfd9a1d")
+            New classUsedFile(ExecFileProgram, "5dc18d6ff743e5e0cb17184a2116c63ed1d5b471"),
+            New classUsedFile(ExecFileGo, "5dc18d6ff743e5e0cb17184a2116c63ed1d5b471"),
+            New classUsedFile(ExecFileUninstaller, "5dc18d6ff743e5e0cb17184a2116c63ed1d5b471"),
+            New classUsedFile("daldatro.library.dll", "7477c5d478c704a3807402b51d27adf3f7f6e750")
         }
     End Function
 

@@ -1,0 +1,13 @@
+#!/usr/bin/env bash
+# Starts the wizard with the stand-ins it needs (see README) and stops them when it closes.
+set -u
+cd "$(dirname "$0")/.."
+dotnet build stubs/dataserver -nologo -v q >/dev/null || exit 1
+
+python3 -m http.server --bind 127.0.0.1 47080 --directory stubs/download >/dev/null 2>&1 &
+download=$!
+mono stubs/dataserver/bin/Debug/net48/dataserver.exe &
+data=$!
+trap 'kill $download $data 2>/dev/null' EXIT
+
+PATH="$PWD/stubs/calc:$PATH" MONO_IOMAP=all mono src/bin/Debug/net48/daldatro.exe "$@"
