@@ -67,8 +67,21 @@ Friend Class WizardHelper
     Public Sub logIn(sUser As String, sPassword As String, Optional sButton As String = "btnDialogNextStep")
         Find(Of TextBox)("txtUserName").Text = sUser
         Find(Of MaskedTextBox)("mtxtUserPassword").Text = sPassword
+        Dim sLastEntry As String = lastLogEntryID()
         Click(sButton)
+        ' the loader stores the result on its worker thread, the log line last, while the wizard moves on
+        For i As Integer = 1 To 100
+            If lastLogEntryID() <> sLastEntry Then Return
+            Threading.Thread.Sleep(50)
+        Next
+        Throw New TimeoutException("the loader wrote no log line")
     End Sub
+
+    Private Shared Function lastLogEntryID() As String
+        Using objKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\daldatro\ra-connect\log")
+            Return CStr(objKey?.GetValue("lastEntryID"))
+        End Using
+    End Function
 
     Public ReadOnly Property Title As String
         Get

@@ -355,7 +355,7 @@ Public Class classRegistryLog
           ' larger earlier log are considered.
           ushMaxID = getMaxIDofEntry(False)
 
-          iUnguiltyPos = ushIDofLastEntry - ushMaxID
+          iUnguiltyPos = CInt(ushIDofLastEntry) - ushMaxID
           iPos = ushIDofLastEntry
           Do
             bNotFinishedCheck = True
