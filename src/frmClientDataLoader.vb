@@ -123,9 +123,9 @@ Public Class frmClientDataLoader
     End Sub
 
     Private Sub showOKbutton()
-        If btnOK.InvokeRequired Then
+        If Me.InvokeRequired Then
             Dim objShowOKbuttonHandler As New showOKbuttonHandler(AddressOf Me.showOKbutton)
-            btnOK.Invoke(objShowOKbuttonHandler)
+            Me.Invoke(objShowOKbuttonHandler)
         Else
             btnOK.Visible = True
         End If

@@ -439,7 +439,7 @@ Public Class frmSetupDialog
                 Me.lbTitle.Text = "Ziel-Ordner wählen"
                 Me.lbIntroduction.Text = "Wohin soll " & classBaseData.ProgName & " installiert werden?"
 
-                Me.lbLineA1.Visible = True
+                Me.lbLineA1.Visible = bUpdateMode
                 If (bUpdateMode = True) Then
                     Me.lbLineA1.Text = "In folgenden Ordner wird " & classBaseData.ProgName & " installiert werden. Klicken Sie auf ""Weiter"" um fortzufahren."
                 End If

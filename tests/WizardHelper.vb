@@ -33,8 +33,9 @@ Friend Class WizardHelper
                 Messages.Add(CStr(objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(objForm)))
                 objForm.DialogResult = DialogResult.OK
             ElseIf TypeOf objForm Is frmClientDataLoader AndAlso objForm.Controls.Find("btnOK", True)(0).Visible Then
-                ' a failed load waits for OK in the loader
+                ' a failed load waits for OK in the loader; a button made on another thread would not take a click
                 Messages.Add(objForm.Controls.Find("lbStatus", True)(0).Text)
+                If objForm.Controls.Find("btnOK", True)(0).InvokeRequired Then Messages.Add("OK belongs to another thread")
                 CType(objForm.Controls.Find("btnOK", True)(0), Button).PerformClick()
             End If
         Next

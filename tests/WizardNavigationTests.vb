@@ -25,6 +25,7 @@ Public Class WizardNavigationTests
             Assert.True(btnNext.Right <= btnNext.Parent.ClientSize.Width)
             objWizard.Click("btnDialogNextStep")
             Assert.Equal("Ziel-Ordner wählen", objWizard.Title)
+            Assert.False(objWizard.Find(Of Label)("lbLineA1").Visible, "the licence page's scroll hint is left on the folder page")
         End Using
     End Sub
 
