@@ -29,9 +29,9 @@ Public Class classBaseData
     ''' </summary>
     Public Shared Function getUsedFiles() As List(Of classUsedFile)
         Return New List(Of classUsedFile) From {
-            New classUsedFile(ExecFileProgram, "5dc18d6ff743e5e0cb17184a2116c63ed1d5b471"),
-            New classUsedFile(ExecFileGo, "5dc18d6ff743e5e0cb17184a2116c63ed1d5b471"),
-            New classUsedFile(ExecFileUninstaller, "5dc18d6ff743e5e0cb17184a2116c63ed1d5b471"),
+            New classUsedFile(ExecFileProgram, "76ff9c8b599a7c2267502e37d3e10a573705647d"),
+            New classUsedFile(ExecFileGo, "76ff9c8b599a7c2267502e37d3e10a573705647d"),
+            New classUsedFile(ExecFileUninstaller, "76ff9c8b599a7c2267502e37d3e10a573705647d"),
             New classUsedFile("daldatro.library.dll", "7477c5d478c704a3807402b51d27adf3f7f6e750")
         }
     End Function
