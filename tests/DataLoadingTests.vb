@@ -8,14 +8,9 @@ Public Class DataLoadingTests
     Private Shared ReadOnly UsersFile As String = Path.Combine(RepositoryRoot, "stubs", "dataserver", "users.txt")
 
     Private Shared Function installWizard() As WizardHelper
-        Dim objServer As Process = startDownloadServer()
-        Try
-            Dim objWizard As New WizardHelper()
-            objWizard.install(Path.Combine(newTempFolder(), "ra-connect"))
-            Return objWizard
-        Finally
-            [stop](objServer)
-        End Try
+        Dim objWizard As New WizardHelper()
+        objWizard.install(Path.Combine(newTempFolder(), "ra-connect"))
+        Return objWizard
     End Function
 
     Private Shared Function load(ParamArray arrushPorts() As UInt16) As classResultOfClientDataLoader

@@ -12,18 +12,13 @@ Public Class FinishCancelUpdateTests
 
     ''' <summary>A wizard on the Installed page after a new installation into sInstallPath.</summary>
     Private Shared Function installedWizard(sInstallPath As String) As WizardHelper
-        Dim objDownload As Process = startDownloadServer()
-        Try
-            Using New DataServer(UsersFile, {47011})
-                Dim objWizard As New WizardHelper()
-                objWizard.install(sInstallPath)
-                objWizard.logIn("mustermann", "geheim123")
-                Assert.Equal("Gratulation", objWizard.Title)
-                Return objWizard
-            End Using
-        Finally
-            [stop](objDownload)
-        End Try
+        Using New DataServer(UsersFile, {47011})
+            Dim objWizard As New WizardHelper()
+            objWizard.install(sInstallPath)
+            objWizard.logIn("mustermann", "geheim123")
+            Assert.Equal("Gratulation", objWizard.Title)
+            Return objWizard
+        End Using
     End Function
 
     <Fact>
@@ -61,21 +56,16 @@ Public Class FinishCancelUpdateTests
     <Fact>
     Public Sub CancelRollsBackFilesFoldersAndProgramData()
         Dim sParent As String = newTempFolder()
-        Dim objServer As Process = startDownloadServer()
-        Try
-            Using objWizard As New WizardHelper()
-                objWizard.install(Path.Combine(sParent, "a", "ra-connect"))
-                Assert.Equal("Benutzerdaten abrufen", objWizard.Title)
+        Using objWizard As New WizardHelper()
+            objWizard.install(Path.Combine(sParent, "a", "ra-connect"))
+            Assert.Equal("Benutzerdaten abrufen", objWizard.Title)
 
-                objWizard.Click("btnDialogCancel")
+            objWizard.Click("btnDialogCancel")
 
-                Assert.False(objWizard.Form.Visible)
-                Assert.Empty(Directory.GetFileSystemEntries(sParent))
-                Assert.False(classRegistryHandler.areProgrammDataDefined())
-            End Using
-        Finally
-            [stop](objServer)
-        End Try
+            Assert.False(objWizard.Form.Visible)
+            Assert.Empty(Directory.GetFileSystemEntries(sParent))
+            Assert.False(classRegistryHandler.areProgrammDataDefined())
+        End Using
     End Sub
 
     <Fact>
@@ -108,21 +98,15 @@ Public Class FinishCancelUpdateTests
             objOld.SetValue("DisplayName", "ra-connect 2.4")
             objOld.SetValue("InstallLocation", sOldFolder & "/")
         End Using
-        Dim objServer As Process = startDownloadServer()
-        Try
-            Using objWizard As New WizardHelper()
-                objWizard.install(Path.Combine(newTempFolder(), "ra-connect"))
+        Using objWizard As New WizardHelper()
+            objWizard.install(Path.Combine(newTempFolder(), "ra-connect"))
 
-                Assert.Contains("ra-connect wird bereits ausgeführt", Assert.Single(objWizard.Messages))
-                Assert.True(objRunning.HasExited)
-                Assert.False(Directory.Exists(sOldFolder))
-                Assert.Null(Registry.CurrentUser.OpenSubKey(UninstallKey & "ra-connect_is1"))
-                Assert.Equal("Benutzerdaten abrufen", objWizard.Title)
-            End Using
-        Finally
-            [stop](objServer)
-            If Not objRunning.HasExited Then objRunning.Kill()
-        End Try
+            Assert.Contains("ra-connect wird bereits ausgeführt", Assert.Single(objWizard.Messages))
+            Assert.True(objRunning.HasExited)
+            Assert.False(Directory.Exists(sOldFolder))
+            Assert.Null(Registry.CurrentUser.OpenSubKey(UninstallKey & "ra-connect_is1"))
+            Assert.Equal("Benutzerdaten abrufen", objWizard.Title)
+        End Using
     End Sub
 
 End Class

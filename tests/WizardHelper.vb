@@ -57,11 +57,16 @@ Friend Class WizardHelper
         Click("btnDialogNextStep")
     End Sub
 
-    ''' <summary>Chooses the folder and runs the install step (Next on the folder page).</summary>
-    Public Sub install(sInstallPath As String)
+    ''' <summary>Chooses the folder and runs the install step (Next on the folder page) against the download stand-in.</summary>
+    Public Sub install(sInstallPath As String, Optional sServedFolder As String = Nothing)
         goToFolderPage()
         Find(Of TextBox)("txtInstallPath").Text = sInstallPath
-        Click("btnDialogNextStep")
+        Dim objServer As Process = startDownloadServer(sServedFolder)
+        Try
+            Click("btnDialogNextStep")
+        Finally
+            [stop](objServer)
+        End Try
     End Sub
 
     ''' <summary>Enters the credentials on the credentials page and presses the given button.</summary>
