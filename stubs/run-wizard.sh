@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Starts the wizard with the stand-ins it needs (see README) and stops them when it closes.
+# Starts the built wizard with the stand-ins it needs (see README) and stops them when it closes.
 set -u
 cd "$(dirname "$0")/.."
 dotnet build stubs/dataserver -nologo -v q >/dev/null || exit 1

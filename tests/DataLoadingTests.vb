@@ -54,11 +54,13 @@ Public Class DataLoadingTests
     End Sub
 
     <Fact>
-    Public Sub SkipOnTheRetryPageGoesToTheInstalledPage()
+    Public Sub TheRetryPageOpensThePortHelpAndSkipGoesToTheInstalledPage()
         Using objWizard As WizardHelper = installWizard()
             objWizard.logIn("mustermann", "geheim123")
 
             Assert.Equal("Es konnte keine Verbindung zum Server hergestellt werden.", Assert.Single(objWizard.Messages))
+            objWizard.clickLink("llbOpenHelp")
+            Assert.Equal("Hilfe - Firewalls und TCP-Ports: 47011, 47012, 47013", objWizard.Messages.Last())
             objWizard.Click("btnDialogSkipStep")
             Assert.Equal("Gratulation", objWizard.Title)
         End Using

@@ -32,6 +32,9 @@ Friend Class WizardHelper
             If objForm.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(objForm)))
                 objForm.DialogResult = DialogResult.OK
+            ElseIf TypeOf objForm Is frmHelpPageSimple AndAlso objForm.Visible Then
+                Messages.Add(objForm.Text & ": " & objForm.Controls.Find("lbLineF", True)(0).Text)
+                CType(objForm.Controls.Find("btnDialogOK", True)(0), Button).PerformClick()
             ElseIf TypeOf objForm Is frmClientDataLoader AndAlso objForm.Controls.Find("btnOK", True)(0).Visible Then
                 ' a failed load waits for OK in the loader; a button made on another thread would not take a click
                 Messages.Add(objForm.Controls.Find("lbStatus", True)(0).Text)
@@ -88,6 +91,12 @@ Friend Class WizardHelper
             Return CStr(objKey?.GetValue("lastEntryID"))
         End Using
     End Function
+
+    Public Sub clickLink(sLinkLabel As String)
+        Dim llbLink As LinkLabel = Find(Of LinkLabel)(sLinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(llbLink, {New LinkLabelLinkClickedEventArgs(llbLink.Links(0))})
+        Application.DoEvents()
+    End Sub
 
     Public ReadOnly Property Title As String
         Get
