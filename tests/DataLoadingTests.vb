@@ -13,12 +13,6 @@ Public Class DataLoadingTests
         Return objWizard
     End Function
 
-    Private Shared Function load(ParamArray arrushPorts() As UInt16) As classResultOfClientDataLoader
-        Dim objLoader As New classClientDataLoader(Nothing, classRegistryHandler.ApplicationMode, classRegistryHandler.DebugMode, False, classConstantsHandler.HostOfDataServer, arrushPorts)
-        objLoader.startSyncProcess("mustermann", "geheim123")
-        Return objLoader.objResult
-    End Function
-
     <Fact>
     Public Sub GoodCredentialsFetchAndStoreTheTransferData()
         Using objServer As New DataServer(UsersFile, {47011}), objWizard As WizardHelper = installWizard()
@@ -69,14 +63,14 @@ Public Class DataLoadingTests
     <Fact>
     Public Sub ThePortsAreTriedInOrderUntilOneAnswers()
         Using New DataServer(UsersFile, {47013})
-            Dim objResult As classResultOfClientDataLoader = load(47011, 47012, 47013)
+            Dim objResult As classResultOfClientDataLoader = loadAccountData(47011, 47012, 47013)
 
             Assert.Equal(1S, objResult.ErrorCode)
             Assert.Equal(47013, objResult.TCPport)
             Assert.Contains("Autohaus Mustermann GmbH", objResult.TransferData)
         End Using
-        Assert.Equal(902S, load(47011).ErrorCode)
-        Assert.Equal(901S, load().ErrorCode)
+        Assert.Equal(902S, loadAccountData(47011).ErrorCode)
+        Assert.Equal(901S, loadAccountData().ErrorCode)
     End Sub
 
 End Class

@@ -1,5 +1,7 @@
 Imports System.IO
 Imports System.Net.Sockets
+Imports daldatro.tortefen.dataloading
+Imports daldatro.tortefen.settings
 
 ''' <summary>
 ''' Starts the stand-ins from stubs/ that a test needs and stops them again.
@@ -13,6 +15,17 @@ Friend Module StandIns
         Dim objServer As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server --bind 127.0.0.1 47080 --directory """ & If(sFolder, Path.Combine(RepositoryRoot, "stubs", "download")) & """") With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
         waitForPort(47080)
         Return objServer
+    End Function
+
+    ''' <summary>Loads the account data as the loader dialog does, on the calling thread.</summary>
+    Public Function loadAccountData(ParamArray arrushPorts() As UInt16) As classResultOfClientDataLoader
+        Return loadAccountData("mustermann", "geheim123", arrushPorts)
+    End Function
+
+    Public Function loadAccountData(sUser As String, sPassword As String, arrushPorts() As UInt16) As classResultOfClientDataLoader
+        Dim objLoader As New classClientDataLoader(Nothing, classRegistryHandler.ApplicationMode, classRegistryHandler.DebugMode, False, classConstantsHandler.HostOfDataServer, arrushPorts)
+        objLoader.startSyncProcess(sUser, sPassword)
+        Return objLoader.objResult
     End Function
 
     Public Sub waitForPort(iPort As Integer)

@@ -1,7 +1,7 @@
 Public Class WizardNavigationTests
 
     <Fact>
-    Public Sub WalksFromWelcomeOverTheLicenceToTheFolderPage()
+    Public Sub WalksFromWelcomeOverTheLicenceToTheFolderPageWhichRefusesAnEmptyPath()
         Using objWizard As New WizardHelper()
             Assert.StartsWith("Willkommen zum ra-connect", objWizard.Title)
             Dim btnNext As Button = objWizard.Find(Of Button)("btnDialogNextStep")
@@ -26,6 +26,12 @@ Public Class WizardNavigationTests
             objWizard.Click("btnDialogNextStep")
             Assert.Equal("Ziel-Ordner wählen", objWizard.Title)
             Assert.False(objWizard.Find(Of Label)("lbLineA1").Visible, "the licence page's scroll hint is left on the folder page")
+
+            ' an empty path is refused with a warning
+            objWizard.Find(Of TextBox)("txtInstallPath").Text = "  "
+            objWizard.Click("btnDialogNextStep")
+            Assert.Contains("gültigen Pfad", Assert.Single(objWizard.Messages))
+            Assert.Equal("Ziel-Ordner wählen", objWizard.Title)
         End Using
     End Sub
 
