@@ -5,7 +5,6 @@ Imports daldatro.tortefen.settings
 
 Public Class DataLoadingTests
 
-    Private Shared ReadOnly UsersFile As String = Path.Combine(RepositoryRoot, "stubs", "dataserver", "users.txt")
 
     Private Shared Function installWizard() As WizardHelper
         Dim objWizard As New WizardHelper()

@@ -6,7 +6,6 @@ Imports DataServerStandIn
 
 Public Class FinishCancelUpdateTests
 
-    Private Shared ReadOnly UsersFile As String = Path.Combine(RepositoryRoot, "stubs", "dataserver", "users.txt")
     Private Const RunKey As String = "Software\Microsoft\Windows\CurrentVersion\Run"
     Private Const UninstallKey As String = "Software\Microsoft\Windows\CurrentVersion\Uninstall\"
 

@@ -55,7 +55,7 @@ Public Class ProtocolTests
 
     <Fact>
     Public Sub PercentAndSemicolonInThePasswordTravelIntact()
-        Using objServer As New DataServer(Path.Combine(RepositoryRoot, "stubs", "dataserver", "users.txt"), {47011})
+        Using objServer As New DataServer(UsersFile, {47011})
             Assert.Equal(1S, loadAccountData("schmidt", "Sommer%24", {47011US}).ErrorCode)
             Assert.Equal(941S, loadAccountData("schmidt", "Sommer%2;4", {47011US}).ErrorCode)
         End Using

@@ -9,6 +9,7 @@ Imports daldatro.tortefen.settings
 Friend Module StandIns
 
     Public ReadOnly RepositoryRoot As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+    Public ReadOnly UsersFile As String = Path.Combine(RepositoryRoot, "stubs", "dataserver", "users.txt")
 
     ''' <summary>The download stand-in (python's http.server) over the given folder, on the port of InstallerDownloadLink.</summary>
     Public Function startDownloadServer(Optional sFolder As String = Nothing) As Process
