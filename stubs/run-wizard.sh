@@ -14,4 +14,4 @@ mono stubs/dataserver/bin/Debug/net48/dataserver.exe &
 data=$!
 trap 'kill $download $data 2>/dev/null' EXIT
 
-PATH="$PWD/stubs/calc:$PATH" MONO_IOMAP=all mono src/bin/Debug/net48/daldatro.exe "$@"
+PATH="$PWD/stubs/calc:$PATH" FONTCONFIG_FILE="$PWD/stubs/fonts.conf" MONO_IOMAP=all mono src/bin/Debug/net48/daldatro.exe "$@"
