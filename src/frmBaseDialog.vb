@@ -59,6 +59,12 @@ Public Class frmBaseDialog
         setWindowCaption()
         initControlsOnFormModeChange()
         executeAfterFormModeChange()
+
+        ' Focus only once the page has shown its buttons again
+        Select Case byFormMode
+            Case enumFormMode.frmmPage1
+                btnDialogNextStep.Focus()
+        End Select
     End Sub
 
     Protected Overridable Sub initControlsOnFormModeChange()
@@ -95,11 +101,6 @@ Public Class frmBaseDialog
             .Visible = False
             .Text = "Fertig"
         End With
-
-        Select Case byFormMode
-            Case enumFormMode.frmmPage1
-                btnDialogNextStep.Focus()
-        End Select
 
     End Sub
 

@@ -94,6 +94,13 @@ Public Class frmClientDataLoader
         ' Keeps the last status message readable for one second before the form may close itself.
         Thread.Sleep(1000)
 
+        ' Set and handled before the form closes, so the handler already sees DataLoadingCompleted
+        ' as True and Result filled in, and so does the caller once the dialog returns.
+        Me._bDataLoadingCompleted = True
+        If (Not Me._objEvaluateResultHandler Is Nothing) Then
+            Me._objEvaluateResultHandler()
+        End If
+
         ' An ErrorCode of 1 means success and closes the form; any other value leaves it open
         ' until OK is pressed.
         If (Me._objResult.ErrorCode = 1) Then
@@ -102,12 +109,6 @@ Public Class frmClientDataLoader
         Else
             'Do not close this form until the user pressed the OK button!
             Call showOKbutton()
-        End If
-        ' Set before the handler runs, so the handler already sees DataLoadingCompleted as True
-        ' and Result filled in.
-        Me._bDataLoadingCompleted = True
-        If (Not Me._objEvaluateResultHandler Is Nothing) Then
-            Me._objEvaluateResultHandler()
         End If
     End Sub
 

@@ -265,9 +265,9 @@ Public Class frmSetupDialog
     Private Sub handleButtonClickOnInput2(bOnlyAutomaticPortSelection As Boolean)
         'Automatic mode for port selection
         If (bOnlyAutomaticPortSelection = False) Then
-            ' A manual port is stored only in frmmReInput2, and only when the selected index is
-            ' above 0. Index 0 and no selection (-1) both fall back to automatic selection.
-            If (Me.byFormMode = enumFormMode.frmmReInput2 And Me.cmbbxOptionalSelection.SelectedIndex > 0) Then
+            ' A manual port is stored only in frmmReInput2, and only while the option is ticked and
+            ' a port is selected. Otherwise the selection is automatic.
+            If (Me.byFormMode = enumFormMode.frmmReInput2 And Me.chkbxOptionalSelection.Checked And Me.cmbbxOptionalSelection.SelectedIndex >= 0) Then
                 classRegistryHandler.setSelectedPort(cmbbxOptionalSelection.SelectedIndex)
                 ' setSelectedPort receives the index, while activateManualPortSelection receives
                 ' the UInt16 port value added to the list in initControls.
@@ -887,7 +887,12 @@ Public Class frmSetupDialog
         ' a result is how the loop is left. If DataLoadingCompleted never becomes true, the loop
         ' ends without changing the mode.
         Do Until iMaxRetrysOnNotLoadedData <= 0
-            If (Me.frmClientDataLoader.DataLoadingCompleted = True) Then
+            If (Me.frmClientDataLoader Is Nothing) Then
+                'no loader without a port: unblock this form and make a retry step
+                blockForm(False)
+                changeFormMode(enumFormMode.frmmReInput2)
+                iMaxRetrysOnNotLoadedData = 0
+            ElseIf (Me.frmClientDataLoader.DataLoadingCompleted = True) Then
                 'unblock this form
                 blockForm(False)
 
@@ -927,8 +932,9 @@ Public Class frmSetupDialog
         lstPossiblePortValues = classDataEvaluation.getUsablePortlist()
 
         ' When getUsablePortlist returns Nothing there is no port to offer; the loader is then
-        ' neither created nor shown.
+        ' neither created nor shown, and no loader of an earlier attempt is kept.
         If (lstPossiblePortValues Is Nothing) Then
+            Me.frmClientDataLoader = Nothing
             MsgBox("Es war leider nicht möglich, einen verwendbaren Port auszumachen." & vbNewLine &
                    vbNewLine &
                    "Der Vorgang wird abgebrochen.",

@@ -37,6 +37,38 @@ Public Class PrintingTests
         Assert.All(arrobjPages, Sub(p) Assert.True(hasInk(p, 150)))
     End Sub
 
+    ''' <summary>Lines as one-line blocks, printed as the help page prints its blocks; lstiFirstBlocks gets the first block of each page.</summary>
+    Private Shared Function blockDocument(arrsLines() As String, lstiFirstBlocks As List(Of Integer)) As PrintDocument
+        Dim objFont As New Font("Arial", 10)
+        Dim objPrint As New daldatro.library.printing.classPrintDocument("Zeilen", objFont)
+        For Each sLine As String In arrsLines
+            objPrint.addTextblock(sLine, objFont, 0, 0, 0, 0)
+        Next
+        Dim objDocument As New PrintDocument()
+        AddHandler objDocument.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                              lstiFirstBlocks.Add(objPrint.CurrentIDofTextblock)
+                                              Do Until objPrint.printTextBlock(e) = True
+                                              Loop
+                                          End Sub
+        Return objDocument
+    End Function
+
+    <Fact>
+    Public Sub ABlockThatMeetsTheEndOfAPageStartsWholeOnTheNext()
+        Dim arrsLines() As String = Enumerable.Range(1, 80).Select(Function(i) "Zeile " & i).ToArray()
+        Dim lstiFirstBlocks As New List(Of Integer)
+        Dim objSecondPage As Bitmap = printToImages(blockDocument(arrsLines, lstiFirstBlocks))(1)
+        ' the same lines from that block on, printed from a first page
+        Dim objFirstPage As Bitmap = printToImages(blockDocument(arrsLines.Skip(lstiFirstBlocks(1)).ToArray(), New List(Of Integer)))(0)
+
+        ' between the line below the header and the line above the footer both pages are alike
+        For y As Integer = objFirstPage.Height \ 10 To objFirstPage.Height * 9 \ 10
+            For x As Integer = 0 To objFirstPage.Width - 1
+                Assert.True(objFirstPage.GetPixel(x, y) = objSecondPage.GetPixel(x, y), "differs at " & x & "," & y)
+            Next
+        Next
+    End Sub
+
     <Fact>
     Public Sub ThePortHelpPagePrintsOnOnePage()
         Using frmHelp As New frmHelpPageSimple(frmHelpPageSimple.enumHelpPageContents.hpcPortSelection)

@@ -5,11 +5,16 @@ Imports daldatro.library.crypto
 Imports daldatro.tortefen.crypto
 Imports daldatro.tortefen.dataloading
 Imports DataServerStandIn
+Imports daldatro.library.application
+Imports daldatro.tortefen.settings
 
 ''' <summary>The rules of the client side of the data server's line protocol.</summary>
 Public Class ProtocolTests
 
     Private Const MisbehavingPort As UShort = 47014
+    Private Shared objServerThread As Threading.Thread
+    ''' <summary>The last line the misbehaving server read: the client's closing line.</summary>
+    Private Shared sClosingLine As String
 
     ''' <summary>
     ''' A data server for one connection: it answers the KEY line with sKeyAnswer (Nothing: accepts
@@ -30,10 +35,11 @@ Public Class ProtocolTests
                         objReader.ReadLine()
                         objWriter.WriteLine(fnAnswer(sKey))
                     Next
-                    objReader.ReadLine()
+                    sClosingLine = objReader.ReadLine()
                 End Using
             End Sub) With {.IsBackground = True}
         objThread.Start()
+        objServerThread = objThread
         Return objListener
     End Function
 
@@ -50,6 +56,7 @@ Public Class ProtocolTests
             Return loadAccountData(MisbehavingPort)
         Finally
             objServer.Stop()
+            objServerThread.Join(5000)
         End Try
     End Function
 
@@ -65,12 +72,48 @@ Public Class ProtocolTests
     Public Sub TheClientRefusesAnswersItCannotTrust()
         ' another key than the one offered
         Assert.Equal(922S, loadFrom(misbehavingServer("1 3E7")).ErrorCode)
-        ' an answer without the agreed encryption
+        ' an answer without the agreed encryption; the line stays encrypted up to its closing line
         Assert.Equal(931S, loadFrom(misbehavingServer(Nothing, Function(sKey) "1 mustermann")).ErrorCode)
+        Assert.NotEqual("CLOSE", sClosingLine)
         ' transfer data that do not match their checksum
         Dim sXML As String = New classSmallTransferDataHandler.classTransferData().serializeToXMLstring()
         Dim sData As String = classMessageLineAnswer.generateMessageLine(1US, Date.Now.ToString("o"), "0001010F", classHashfunctions.generateSHA1hash("other"), classBase64Encoding.convertUTF8textToBase64(sXML))
         Assert.Equal(913S, loadFrom(misbehavingServer(Nothing, encrypted("1 mustermann"), encrypted(sData))).ErrorCode)
+    End Sub
+
+    <Fact>
+    Public Sub TwoAnswerLinesInOnePacketAreBothReceived()
+        Dim objListener As New TcpListener(IPAddress.Loopback, MisbehavingPort)
+        objListener.Start()
+        Try
+            Dim objClient As New classDataLoadingClient(enumApplicationModes.appmRealMode, enumDebugModes.debmNone, False)
+            Assert.Equal(1S, objClient.openConnection(classConstantsHandler.HostOfDataServer, {MisbehavingPort}))
+            Using objServer As TcpClient = objListener.AcceptTcpClient()
+                Dim arrbyLines() As Byte = Text.Encoding.ASCII.GetBytes("1 eins" & vbCrLf & "1 zwei" & vbCrLf)
+                objServer.GetStream().Write(arrbyLines, 0, arrbyLines.Length)
+                objServer.Client.Shutdown(SocketShutdown.Send)
+                Dim sFirst As String = Nothing, sSecond As String = Nothing
+                objClient.receiveMessage(sFirst)
+                objClient.receiveMessage(sSecond)
+                Assert.Equal({"1 eins", "1 zwei"}, {sFirst, sSecond})
+            End Using
+        Finally
+            objListener.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AFailureInsideAnAsynchronousLoadBecomesAFailedResult()
+        ' the loader's form is gone while the worker sends it its first status
+        Dim frmGone As New Form()
+        frmGone.Dispose()
+        Dim objDone As New Threading.ManualResetEvent(False)
+        Dim objLoader As New classClientDataLoader(frmGone, enumApplicationModes.appmRealMode, enumDebugModes.debmNone, False, classConstantsHandler.HostOfDataServer, {47011US},
+                                                   Sub() objDone.Set(), Sub(sMessage As String) Diagnostics.Debug.WriteLine(sMessage))
+        objLoader.startASyncProcess("mustermann", "geheim123")
+
+        Assert.True(objDone.WaitOne(10000))
+        Assert.NotEqual(1S, objLoader.objResult.ErrorCode)
     End Sub
 
 End Class

@@ -24,7 +24,7 @@ Public Class classProgramVersion
         convertVersionString(sVersionComplete, _byMajorVersion, _byMinorVersion, _uintRevision, _uintBuild)
     End Sub
 
-    Private Shared Sub convertVersionString(ByVal sVersionComplete As String, ByRef byMajorVersion As Byte, ByRef byMinorVersion As Byte, ByRef uintRevision As Integer, ByRef uintBuild As UInt32)
+    Private Shared Sub convertVersionString(ByVal sVersionComplete As String, ByRef byMajorVersion As Byte, ByRef byMinorVersion As Byte, ByRef uintRevision As UInt32, ByRef uintBuild As UInt32)
         Dim sVersions() As String
 
         'reset version numbers
@@ -44,20 +44,24 @@ Public Class classProgramVersion
                     byMajorVersion = CByte(sVersions(0))
                     byMinorVersion = CByte(sVersions(1))
 
-                    ' With three parts the third goes to Build, not Revision: "1.2.3" becomes
-                    ' Major 1, Minor 2, Revision 0, Build 3.
+                    ' With three parts the third is the Revision, as in a four-part text: "1.2.3"
+                    ' becomes Major 1, Minor 2, Revision 3, Build 0.
                     If sVersions.Length = 3 Then
                         'lese, falls bekannt, die Revision- und Build-Nummer
-                        uintBuild = CUInt(sVersions(2))
+                        uintRevision = CUInt(sVersions(2))
 
                     ElseIf sVersions.Length = 4 Then
                         'lese, falls bekannt, die Revision- und Build-Nummer
                         uintRevision = CUInt(sVersions(2))
-                        uintBuild = CInt(sVersions(3))
+                        uintBuild = CUInt(sVersions(3))
                     End If
                 End If
 
             Catch
+                byMajorVersion = 0
+                byMinorVersion = 0
+                uintRevision = 0
+                uintBuild = 0
             End Try
         End If
     End Sub
@@ -251,7 +255,6 @@ Public Class classProgramVersion
         If iCountDigits >= 2 Then
             sResult = _byMajorVersion & ("."c) & _byMinorVersion
 
-            ' Three parts print Revision, so a version parsed from "1.2.3" prints as "1.2.0" here.
             If iCountDigits = 3 Then
                 sResult &= "." & Revision
             ElseIf iCountDigits = 4 Then

@@ -226,6 +226,8 @@ Public MustInherit Class classParametersOfApplicationBase
                 sPattern = "-execmode=(test|real)"
                 If objCurrentNewRuleValue.Rule.Length > 0 Then
                     sPattern = " " & sPattern
+                Else
+                    sPattern = "(^| )" & sPattern
                 End If
                 sRestPattern &= "|(?<execmode>" & sPattern & ")"
             End If
@@ -243,7 +245,13 @@ Public MustInherit Class classParametersOfApplicationBase
                 If Not _dicsbHandlingOptions("noDebugModeComplete") Then
                     sPattern &= "|complete"
                 End If
-                sPattern = " -debug(=(" & sPattern & "))"
+                ' As the first parameter the option has no space before it
+                sPattern = "-debug(=(" & sPattern & "))"
+                If objCurrentNewRuleValue.Rule.Length > 0 Then
+                    sPattern = " " & sPattern
+                Else
+                    sPattern = "(^| )" & sPattern
+                End If
                 sRestPattern &= "|(?<debugmode>" & sPattern & ")"
             End If
             sRestPattern = Regex.Replace(sRestPattern, "^\|", "")
@@ -358,15 +366,15 @@ Public MustInherit Class classParametersOfApplicationBase
             ' Get debug mode
             If objMatch.Groups("debugmode").Success Then
                 sExecModeExpression = objMatch.Groups("debugmode").Value
-                If Regex.Match(sExecModeExpression, "^ -debug=none$", objRegexMatchStyle).Success Then
+                If Regex.Match(sExecModeExpression, "^[ ]?-debug=none$", objRegexMatchStyle).Success Then
                     _objDebugMode = enumDebugModes.debmNone
-                ElseIf Regex.Match(sExecModeExpression, "^ -debug=simple$", objRegexMatchStyle).Success Then
+                ElseIf Regex.Match(sExecModeExpression, "^[ ]?-debug=simple$", objRegexMatchStyle).Success Then
                     _objDebugMode = enumDebugModes.debmSimple
-                ElseIf Regex.Match(sExecModeExpression, "^ -debug=normal$", objRegexMatchStyle).Success Then
+                ElseIf Regex.Match(sExecModeExpression, "^[ ]?-debug=normal$", objRegexMatchStyle).Success Then
                     _objDebugMode = enumDebugModes.debmNormal
-                ElseIf Regex.Match(sExecModeExpression, "^ -debug=complete$", objRegexMatchStyle).Success Then
+                ElseIf Regex.Match(sExecModeExpression, "^[ ]?-debug=complete$", objRegexMatchStyle).Success Then
                     _objDebugMode = enumDebugModes.debmComplete
-                ElseIf Regex.Match(sExecModeExpression, "^ -debug=extended$", objRegexMatchStyle).Success Then
+                ElseIf Regex.Match(sExecModeExpression, "^[ ]?-debug=extended$", objRegexMatchStyle).Success Then
                     _objDebugMode = enumDebugModes.debmExtended
                 End If
             End If
@@ -491,7 +499,7 @@ Public MustInherit Class classParametersOfApplicationBase
             objReturnValue = enumApplicationModes.appmTestMode
         Else
 
-            sCheckPattern = " -execmode=test( |$)"
+            sCheckPattern = "(^| )-execmode=test( |$)"
             If checkParameters(sParameterString, sCheckPattern, bCaseSensitive) Then
                 objReturnValue = enumApplicationModes.appmTestMode
             Else
@@ -503,7 +511,7 @@ Public MustInherit Class classParametersOfApplicationBase
 
                 Else
 
-                    sCheckPattern = " -execmode=real( |$)"
+                    sCheckPattern = "(^| )-execmode=real( |$)"
                     If checkParameters(sParameterString, sCheckPattern, bCaseSensitive) Then
                         objReturnValue = enumApplicationModes.appmRealMode
 
@@ -526,29 +534,29 @@ Public MustInherit Class classParametersOfApplicationBase
         Dim objReturnValue As enumDebugModes = enumDebugModes.debmNone, sCheckPattern As String
 
         'Check if the parameters defines a debug mode
-        sCheckPattern = " -debug( |$)"
+        sCheckPattern = "(^| )-debug( |$)"
         If checkParameters(sParameterString, sCheckPattern, bCaseSensitive) Then
             objReturnValue = enumDebugModes.debmNormal
         Else
 
-            sCheckPattern = " -debug=simple( |$)"
+            sCheckPattern = "(^| )-debug=simple( |$)"
             If checkParameters(sParameterString, sCheckPattern, bCaseSensitive) Then
                 objReturnValue = enumDebugModes.debmSimple
             Else
 
-                sCheckPattern = " -debug=normal( |$)"
+                sCheckPattern = "(^| )-debug=normal( |$)"
                 If checkParameters(sParameterString, sCheckPattern, bCaseSensitive) Then
                     objReturnValue = enumDebugModes.debmNormal
 
                 Else
 
-                    sCheckPattern = " -debug=extended( |$)"
+                    sCheckPattern = "(^| )-debug=extended( |$)"
                     If checkParameters(sParameterString, sCheckPattern, bCaseSensitive) Then
                         objReturnValue = enumDebugModes.debmExtended
 
                     Else
 
-                        sCheckPattern = " -debug=complete( |$)"
+                        sCheckPattern = "(^| )-debug=complete( |$)"
                         If checkParameters(sParameterString, sCheckPattern, bCaseSensitive) Then
                             objReturnValue = enumDebugModes.debmComplete
 

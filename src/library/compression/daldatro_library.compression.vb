@@ -46,17 +46,20 @@ Public Class classGZIPcompression
         bBuffer = New Byte(1024) {}
 
         objFilestream = File.OpenRead(sOrigFilename)
-        objCompressFile = File.Create(sZipFilename)
+        Try
+            objCompressFile = File.Create(sZipFilename)
 
-        Using objGZipStream As New GZipStream(objCompressFile, CompressionMode.Compress)
-            Do
-                iReadBytes = objFilestream.Read(bBuffer, 0, bBuffer.Length)
+            Using objGZipStream As New GZipStream(objCompressFile, CompressionMode.Compress)
+                Do
+                    iReadBytes = objFilestream.Read(bBuffer, 0, bBuffer.Length)
 
-                If iReadBytes > 0 Then objGZipStream.Write(bBuffer, 0, iReadBytes)
-            Loop While iReadBytes <> 0
-        End Using
+                    If iReadBytes > 0 Then objGZipStream.Write(bBuffer, 0, iReadBytes)
+                Loop While iReadBytes <> 0
+            End Using
+        Finally
+            objFilestream.Close()
+        End Try
 
-        objFilestream.Close()
         objCompressFile.Close()
 
     End Sub
@@ -97,16 +100,18 @@ Public Class classGZIPcompression
             objFilestream = File.OpenRead(sZipFilename)
             objDecompressFile = File.Create(sOrigFilename)
 
-            Using objGZipStream As New GZipStream(objFilestream, CompressionMode.Decompress)
-                Do
-                    iReadBytes = objGZipStream.Read(bBuffer, 0, bBuffer.Length)
+            Try
+                Using objGZipStream As New GZipStream(objFilestream, CompressionMode.Decompress)
+                    Do
+                        iReadBytes = objGZipStream.Read(bBuffer, 0, bBuffer.Length)
 
-                    If iReadBytes > 0 Then objDecompressFile.Write(bBuffer, 0, iReadBytes)
-                Loop While iReadBytes <> 0
-            End Using
-
-            objFilestream.Close()
-            objDecompressFile.Close()
+                        If iReadBytes > 0 Then objDecompressFile.Write(bBuffer, 0, iReadBytes)
+                    Loop While iReadBytes <> 0
+                End Using
+            Finally
+                objFilestream.Close()
+                objDecompressFile.Close()
+            End Try
 
             objFilestream = Nothing
             objDecompressFile = Nothing

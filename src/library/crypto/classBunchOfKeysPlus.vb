@@ -187,7 +187,7 @@ Namespace library.crypto
             Dim bolRet As Boolean
 
             bolRet = False
-            If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty Then
+            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty Then
                 bolRet = True
             End If
 
@@ -215,7 +215,7 @@ Namespace library.crypto
             Dim bolRet As Boolean
 
             bolRet = False
-            If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(sProgramVersion) Then
+            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(sProgramVersion) Then
                 bolRet = True
             End If
 
@@ -244,7 +244,7 @@ Namespace library.crypto
             Dim bolRet As Boolean
 
             bolRet = False
-            If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(objProgramVersion) Then
+            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(objProgramVersion) Then
                 bolRet = True
             End If
 

@@ -97,7 +97,7 @@ Namespace library.crypto
         ''' <param name="sKey"></param>
         ''' <param name="sDecryptedText"></param>
         ''' <param name="objEncoding"></param>
-        ''' <param name="bSaveMode">default = false; pass a base64 encoded string if true to avoid encoding errors</param>
+        ''' <param name="bSaveMode">default = false: one character per cipher byte (ISO-8859-1); true: a base64 encoded string</param>
         ''' <returns></returns>
         ''' <remarks>more info at many sites, e.g. <a href="http://www.4guysfromrolla.com/webtech/code/RC4impl.shtml">4guysfromrolla.com</a></remarks>
         Public Shared Function encryptString(ByVal sKey As String, ByVal sDecryptedText As String, ByVal objEncoding As Text.Encoding, Optional ByVal bSaveMode As Boolean = False) As String
@@ -113,7 +113,7 @@ Namespace library.crypto
                 If bSaveMode Then
                     sRet = Convert.ToBase64String(arrbyEncryptedText)
                 Else
-                    sRet = objEncoding.GetString(arrbyEncryptedText)
+                    sRet = Text.Encoding.GetEncoding(28591).GetString(arrbyEncryptedText)
                 End If
             Catch
                 sRet = ""
@@ -134,7 +134,7 @@ Namespace library.crypto
                 If Me._bSaveMode Then
                     sRet = Convert.ToBase64String(arrbyEncryptedText)
                 Else
-                    sRet = Me._objEncoding.GetString(arrbyEncryptedText)
+                    sRet = Text.Encoding.GetEncoding(28591).GetString(arrbyEncryptedText)
                 End If
             Catch
                 sRet = ""
@@ -158,7 +158,7 @@ Namespace library.crypto
                 If bSaveMode Then
                     arrbyEncryptedText = Convert.FromBase64String(sEncryptedText)
                 Else
-                    arrbyEncryptedText = objEncoding.GetBytes(sEncryptedText)
+                    arrbyEncryptedText = Text.Encoding.GetEncoding(28591).GetBytes(sEncryptedText)
                 End If
                 arrbyDecryptedText = encryptString(arrshSubstitutionTable, arrbyEncryptedText)
                 sRet = objEncoding.GetString(arrbyDecryptedText)
@@ -179,7 +179,7 @@ Namespace library.crypto
                 If Me._bSaveMode Then
                     arrbyEncryptedText = Convert.FromBase64String(sEncryptedText)
                 Else
-                    arrbyEncryptedText = Me._objEncoding.GetBytes(sEncryptedText)
+                    arrbyEncryptedText = Text.Encoding.GetEncoding(28591).GetBytes(sEncryptedText)
                 End If
                 arrbyDecryptedText = encryptString(Me._arrshSubstitutionTable, arrbyEncryptedText)
                 sRet = Me._objEncoding.GetString(arrbyDecryptedText)

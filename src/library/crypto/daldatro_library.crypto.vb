@@ -120,7 +120,7 @@ Public Class classRijndael128Encryption
         sDecryptedText = stripNullCharacters(sDecryptedText)
 
         'Convert Strings to byte arrays
-        aText = System.Text.Encoding.ASCII.GetBytes(sDecryptedText.ToCharArray)
+        aText = System.Text.Encoding.UTF8.GetBytes(sDecryptedText.ToCharArray)
 
         'Make sure the key is 32 bytes long
         If sKey.Length > 32 Then
@@ -165,6 +165,7 @@ Public Class classRijndael128Encryption
         Dim objCryptoStream As Security.Cryptography.CryptoStream
         Dim aIV() As Byte = {&H79, &HF1, &HA, &H1, &H84, &H4A, &HB, &H27, &HFF, &H5B, &H2D, &H4E, &HE, &HD3, &H16, &H3E}
         Dim bReturnValue As Boolean
+        Dim iRead, iCount As Integer
 
         bReturnValue = True
 
@@ -194,12 +195,16 @@ Public Class classRijndael128Encryption
 
             Try
                 objCryptoStream = New Security.Cryptography.CryptoStream(objMemoryStream, oRijndael.CreateDecryptor(aKey, aIV), Security.Cryptography.CryptoStreamMode.Read)
-                objCryptoStream.Read(aText, 0, aText.Length)
+                ' Read until the stream ends, as one Read may deliver only a part
+                Do
+                    iCount = objCryptoStream.Read(aText, iRead, aText.Length - iRead)
+                    iRead += iCount
+                Loop While iCount > 0 And iRead < aText.Length
                 objMemoryStream.Close()
                 objCryptoStream.Close()
 
                 ' Convert the decrypted byte array to a string.
-                sDecryptedText = System.Text.Encoding.ASCII.GetString(aText)
+                sDecryptedText = System.Text.Encoding.UTF8.GetString(aText)
 
                 'Clean up the string
                 sDecryptedText = stripNullCharacters(sDecryptedText)

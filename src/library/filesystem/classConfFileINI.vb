@@ -431,9 +431,11 @@ Public Class classConfFileINI
 
 			' Status 0 or 1 here means no line was replaced or inserted during the loop, either
 			' because the caption was never found or because the key was missing from the last
-			' section. The pair is then appended after the last line.
+			' section. The pair is then appended after the last line, below a new caption line
+			' when the caption was never found.
 			If iStatus = 0 Or iStatus = 1 Then
 				' Themen-Zeile wurde gefunden oder nicht gefunden, aber unsere Option/Key wurden nicht gefunden.
+				If iStatus = 0 Then lstobjNewLines.Add(New classLineCaption(objAddress.getCaption))
 				lstobjNewLines.Add(New classLineKeyValuePair(objAddress.getKey, sValue))
 				bSuccess = True
 			End If
@@ -501,10 +503,8 @@ Public Class classConfFileINI
 			' Konvertierung von Date auf String
 			Dim sValue As String
 			Try
-				' Written in the current culture's format but read back with de-DE in
-				' day.month.year order. The value round-trips only where the current format is one
-				' de-DE can parse.
-				sValue = dtValue.ToString()
+				' Written in de-DE format, as it is read back in day.month.year order.
+				sValue = dtValue.ToString(New System.Globalization.CultureInfo("de-DE"))
 			Catch ex As Exception
 				sValue = ""
 			End Try
@@ -842,7 +842,7 @@ Public Class classConfFileINI
 			' (visueller Aufbau)
 			'   [Captionname] #Kommentar
 			'		KEY=VALUE #Kommentar
-			Dim regexLine As Regex = New Regex("^[ \t]*(\[(?<caption>([^\]])+)\]){1}(\s*[#;](?<comment>.*))?$")
+			Dim regexLine As Regex = New Regex("^[ \t]*(\[(?<caption>([^\]])+)\]){1}(\s*[#;](?<comment>.*))?[ \t]*$")
 			Dim sComment As String
 			' The pattern is built on every call; the caption may not contain ']'.
 			Dim objMatch As Match = regexLine.Match(sLine)
@@ -852,8 +852,8 @@ Public Class classConfFileINI
 				sComment = objMatch.Groups("comment").Value
 
 				' The caption is trimmed, so "[ Main ]" is found by the address caption "main".
-				' Any text after ']' must start with '#' or ';', otherwise the line is not a
-				' caption.
+				' Any text after ']' other than spaces must start with '#' or ';', otherwise the
+				' line is not a caption.
 				interpretLineAsCaption = New classLineCaption(sCaption.Trim(), sComment)
 			End If
 		End Function
@@ -866,17 +866,17 @@ Public Class classConfFileINI
 			' (visueller Aufbau)
 			'   [Captionname] #Kommentar
 			'		KEY=VALUE #Kommentar
-			Dim regexLine As Regex = New Regex("^[ \t]*(?<key>([^=])+)=(?<value>([^=#;])+)?(\s*[#;](?<comment>.*))?$")
+			Dim regexLine As Regex = New Regex("^[ \t]*(?<key>([^=])+)=(?<value>([^#;])+)?(\s*[#;](?<comment>.*))?$")
 			Dim sComment, sValue As String
-			' The value may not contain '=', '#' or ';', so a line like "url=a=b" matches neither
-			' this pattern nor the comment pattern and is dropped.
+			' The key ends at the first '='; the value may contain '=' but not '#' or ';', so
+			' "url=a=b" gives key "url" and value "a=b".
 			Dim objMatch As Match = regexLine.Match(sLine)
 			If (objMatch.Success) Then
 				' Regular Expression matched
 				Dim sKey As String = objMatch.Groups("key").Value
-				' Only the key is trimmed; the value keeps its spaces, including those before a
-				' trailing comment: "a = 5 #x" gives key "a" and value " 5 ".
-				sValue = objMatch.Groups("value").Value
+				' The key is trimmed and the value loses the spaces before a trailing comment:
+				' "a = 5 #x" gives key "a" and value " 5".
+				sValue = objMatch.Groups("value").Value.TrimEnd()
 				sComment = objMatch.Groups("comment").Value
 
 				interpretLineAsKeyValuePair = New classLineKeyValuePair(sKey.Trim(), sValue, sComment)

@@ -39,11 +39,13 @@ Public Class classConfFileXML
             ' FileStream erstellen
             Dim objFileStream As New FileStream(Me._objFile.sFilePosition, FileMode.Create)
 
-            ' XML in die Datei schreiben
-            objXMLSerializer.Serialize(objFileStream, Me._objBaseOptionContainer)
-
-            ' Die Datei schließen
-            objFileStream.Close()
+            Try
+                ' XML in die Datei schreiben
+                objXMLSerializer.Serialize(objFileStream, Me._objBaseOptionContainer)
+            Finally
+                ' Die Datei schließen
+                objFileStream.Close()
+            End Try
 
         Catch objException As Exception
             bReturn = False
@@ -76,11 +78,13 @@ Public Class classConfFileXML
             ' FileStream erstellen
             Dim objFileStream As New FileStream(Me._objFile.sFilePosition, FileMode.Open)
 
-            ' The real conft file readed
-            Me._objBaseOptionContainer = CType(objXMLSerializer.Deserialize(objFileStream), classBaseOptionContainer)
-
-            ' Die Datei schließen
-            objFileStream.Close()
+            Try
+                ' The real conft file readed
+                Me._objBaseOptionContainer = CType(objXMLSerializer.Deserialize(objFileStream), classBaseOptionContainer)
+            Finally
+                ' Die Datei schließen
+                objFileStream.Close()
+            End Try
 
             ' cleaning
             objFileStream = Nothing
@@ -213,7 +217,8 @@ Public Class classConfFileXML
 #End Region
 
     ''' <summary>
-    ''' False only while the group array is exactly the one-Nothing marker left by the constructor.
+    ''' False only while the group array is exactly the one-Nothing marker left by the constructor,
+    ''' or while there is no group at all, as after reading a file without groups.
     ''' It turns True as soon as any group exists, whether that group came from readXMLfile or from
     ''' a setter.
     ''' </summary>
@@ -222,7 +227,9 @@ Public Class classConfFileXML
 
             Dim bReturn As Boolean = True
 
-            If Me._objBaseOptionContainer._arrobjOptionGroups.Length = 1 Then
+            If Me._objBaseOptionContainer._arrobjOptionGroups Is Nothing OrElse Me._objBaseOptionContainer._arrobjOptionGroups.Length = 0 Then
+                bReturn = False
+            ElseIf Me._objBaseOptionContainer._arrobjOptionGroups.Length = 1 Then
                 If Me._objBaseOptionContainer._arrobjOptionGroups(0) Is Nothing Then
                     bReturn = False
 
@@ -384,10 +391,10 @@ Public Class classConfFileXML
 
                 ' Ein Key kann nicht unter einem Path requested werden
                 ' Den neuen Key hinzufgen
-                If Me._arrobjOptionGroups(0) Is Nothing Then
+                If Me._arrobjOptionGroups Is Nothing OrElse Me._arrobjOptionGroups.Length = 0 OrElse Me._arrobjOptionGroups(0) Is Nothing Then
                     ' A lone Nothing in slot 0 is the empty marker the constructor leaves, so the
-                    ' first group takes that slot instead of growing the array to two. This
-                    ' indexing requires the array to hold at least one slot.
+                    ' first group takes that slot instead of growing the array to two. A file
+                    ' without groups leaves no array at all, and the first group takes slot 0 too.
                     iLen = 0
                 Else
                     iLen = Me._arrobjOptionGroups.Length
@@ -814,7 +821,7 @@ Public Class classConfFileXML
 
                 ' Ein Key kann nicht unter einem Path requested werden
                 ' Den neuen Key hinzufügen
-                If Me._arrobjOptions(0) Is Nothing Then
+                If Me._arrobjOptions Is Nothing OrElse Me._arrobjOptions.Length = 0 OrElse Me._arrobjOptions(0) Is Nothing Then
                     iLen = 0
                 Else
                     iLen = Me._arrobjOptions.Length

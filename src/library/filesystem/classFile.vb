@@ -130,7 +130,7 @@ Namespace library.filesystem
             If System.IO.File.Exists(sFilePosition) Then
 
                 ' renaming file 
-                System.IO.File.Move(sFilePosition, sFilePosition)
+                System.IO.File.Move(sFilePosition, classPath.normalizePathInWindowsStyle(If(sBasePath, getAppPath(Nothing))) & sFilename)
             End If
 
             ' rebuild file object attributes

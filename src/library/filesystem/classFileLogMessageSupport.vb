@@ -33,12 +33,9 @@ Namespace library.filesystem
         Sub New(objOutputFunctions As structLogMessageDelegates)
 
             ' initials vars
-            objLogMessage = Nothing
-            ' Like objLogMessage above, each field is set to Nothing whatever objOutputFunctions
-            ' holds, so the delegates must be assigned after construction before any output
-            ' happens.
-            objConsoleMessage = Nothing
-            objLogAndConsoleMessage = Nothing
+            objLogMessage = objOutputFunctions.objLogMessage
+            objConsoleMessage = objOutputFunctions.objConsoleMessage
+            objLogAndConsoleMessage = objOutputFunctions.objLogAndConsoleMessage
         End Sub
     End Structure
 

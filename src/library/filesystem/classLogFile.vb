@@ -179,8 +179,7 @@ Namespace library.filesystem
                 Dim sFilename As String
                 ' The name is the application title, then "_" and a date part in yyyy (yearly),
                 ' yyyyMM (monthly) or yyyyMMdd (daily) format, then ".log". lftOnlyOneFile gets no
-                ' date part. This branch creates classTextFile without _objEncoding, so it uses
-                ' that class's UTF-8 default.
+                ' date part.
                 sFilename = getTitle(Nothing)
                 If _byFPgenerationLogFileType = enumLogFileTypes.lftYearlyFile Then
 
@@ -202,7 +201,7 @@ Namespace library.filesystem
                 sFilename = sFilename & ".log"
 
                 ' set file object attributes
-                _objTextfile = New classTextFile(_sFPgenerationBasePath, sFilename)
+                _objTextfile = New classTextFile(_objEncoding, _sFPgenerationBasePath, sFilename)
             End If
         End Sub
 
@@ -226,7 +225,7 @@ Namespace library.filesystem
         '@Description("") _
         '@FunctionType("public") _
         '@IsOverloaded("3") _
-        Public Function readFileContent(sFileContent As String) As Byte
+        Public Function readFileContent(ByRef sFileContent As String) As Byte
 
             ' set file object attributes
             generateFilepositionAutomatically()

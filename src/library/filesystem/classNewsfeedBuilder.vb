@@ -494,6 +494,7 @@ Public Class classNewsfeedBuilder
             ' The sorted list holds zero-based indexes into the item list, oldest time first. When
             ' two neighbours in that order carry the same updated time, the later one is moved one
             ' second on. For example, two items both at 12:00:00 become 12:00:00 and 12:00:01.
+            ' Items without a time keep it, so they are written with the build time.
             ' This rewrites the items' own updated values, so building an Atom feed changes the
             ' items it is given. The order is taken once before any change and is not sorted
             ' again.
@@ -502,10 +503,10 @@ Public Class classNewsfeedBuilder
             For iNum_2 = 0 To iNum_1
                iID = lstiIDSort(iNum_2)
                iIDnext = lstiIDSort(iNum_2 + 1)
-               If _lstobjItems(iID).updated = _lstobjItems(iIDnext).updated Then
+               If _lstobjItems(iID).updated = _lstobjItems(iIDnext).updated AndAlso _lstobjItems(iID).updated <> Nothing Then
                   _lstobjItems(iIDnext).updated = _lstobjItems(iID).updated.AddSeconds(1)
-                  If iNum_2 + 2 <= iNum_1 Then
-                     For iNum_3 = iNum_2 + 2 To iNum_1
+                  If iNum_2 + 2 <= iNum_1 + 1 Then
+                     For iNum_3 = iNum_2 + 2 To iNum_1 + 1
                         iIDover = lstiIDSort(iNum_3)
                         If _lstobjItems(iIDover).updated < _lstobjItems(iIDnext).updated Then
                            _lstobjItems(iIDover).updated = _lstobjItems(iIDnext).updated
@@ -586,7 +587,7 @@ Public Class classNewsfeedBuilder
 
                xmlCurrent = .CreateElement("updated", conNamespaceAtom)
                dtLocalUpdate = TimeZone.CurrentTimeZone.ToUniversalTime(dtNow)
-               xmlCurrent.InnerText = dtLocalUpdate.ToString("yyyy-MM-dd") & "T" & dtLocalUpdate.ToString("T") & "Z"
+               xmlCurrent.InnerText = dtLocalUpdate.ToString("yyyy-MM-dd") & "T" & dtLocalUpdate.ToString("HH:mm:ss") & "Z"
                xmlRoot.AppendChild(xmlCurrent)
 
                xmlCurrent = .CreateElement("rights", conNamespaceAtom)
@@ -960,7 +961,7 @@ Public Class classNewsfeedBuilder
                Else
                   dtLocalUpdate = objTimeZone.ToUniversalTime(_dtUpdated)
                End If
-               xmlSub.InnerText = dtLocalUpdate.ToString("yyyy-MM-dd") & "T" & dtLocalUpdate.ToString("T") & "Z"
+               xmlSub.InnerText = dtLocalUpdate.ToString("yyyy-MM-dd") & "T" & dtLocalUpdate.ToString("HH:mm:ss") & "Z"
                xmlItem.AppendChild(xmlSub)
 
                xmlSub = .CreateElement("link",conNamespaceAtom)

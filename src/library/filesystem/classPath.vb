@@ -51,7 +51,7 @@ Namespace library.filesystem
             ' replace all distributed backslashes with only backslashes
             Dim regSlash As System.Text.RegularExpressions.Regex
             regSlash = New System.Text.RegularExpressions.Regex("\\{2,}")
-            normalizePathInWindowsStyle = regSlash.Replace(normalizePathInWindowsStyle, "\\")
+            normalizePathInWindowsStyle = regSlash.Replace(normalizePathInWindowsStyle, "\")
 
             ' replace all file system terminations backslashes
             Dim regTerminationSlash As System.Text.RegularExpressions.Regex

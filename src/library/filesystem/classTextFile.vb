@@ -24,8 +24,7 @@ Namespace library.filesystem
 #Region "Variables"
 
         ''' <summary>
-        ''' Used by the whole-file read and write methods; addSimpleTextOnFile writes with
-        ''' StreamWriter's own default encoding instead.
+        ''' Used by all read and write methods.
         ''' </summary>
         Private _objEncoding As System.Text.Encoding
 
@@ -131,7 +130,7 @@ Namespace library.filesystem
         '@IsOverloaded("0") _
         Public Function readFileContent(ByRef arrsFileContent() As String) As Byte
 
-            Dim i As Short
+            Dim i As Integer
             Dim lstsFileContent As List(Of String) = Nothing
 
             ' check existence
@@ -139,7 +138,7 @@ Namespace library.filesystem
             If readFileContent = 0 Then
 
                 ' get file content
-                ReDim arrsFileContent(lstsFileContent.Count)
+                ReDim arrsFileContent(lstsFileContent.Count - 1)
                 i = 0
                 For Each sLine As String In lstsFileContent
 
@@ -322,9 +321,11 @@ Namespace library.filesystem
                 ' builds more than 1 class (open a file and get a stream)
                 Dim objFileStream As New System.IO.FileStream(sFilePosition, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
                 ' OpenOrCreate creates a missing file and does not truncate an existing one, and
-                ' the seek to the end makes the write an append. No encoding is passed, so the
-                ' writer uses its UTF-8 default rather than _objEncoding. Any exception gives 254.
-                Dim objStreamWriter As New System.IO.StreamWriter(objFileStream)
+                ' the seek to the end makes the write an append in _objEncoding; seeking before the
+                ' writer is made keeps it from putting a preamble inside the file. Any exception
+                ' gives 254.
+                objFileStream.Seek(0, System.IO.SeekOrigin.End)
+                Dim objStreamWriter As New System.IO.StreamWriter(objFileStream, _objEncoding)
 
                 ' set value to true so the file is written to disk as lines are committed
                 ' (no need to call Flush by this object)

@@ -57,10 +57,7 @@ Public Class classControls
         formParent = objControl.FindForm
         If formParent IsNot Nothing Then
             getScreenPositionOfControl = getFormPositionOfControl(objControl)
-            ' A result of (0, 0) is returned as it is, without the screen offset.
-            If getScreenPositionOfControl <> New Point() Then
-                getScreenPositionOfControl = formParent.PointToScreen(getScreenPositionOfControl)
-            End If
+            getScreenPositionOfControl = formParent.PointToScreen(getScreenPositionOfControl)
         Else
             Throw New ArgumentException("Das übergebene Steuerelement besitzt kein Parent-Formular")
         End If

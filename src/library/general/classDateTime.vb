@@ -109,16 +109,24 @@ Public Class classDateTime
             ' Counts whole weeks from 1 January, so week 3 starts the count 14 days later.
             iDaysTemp = (byWeeknumber - 1) * 7
             dateTemp = dateTemp.AddDays(iDaysTemp)
-            If dateTemp.DayOfWeek <= 4 Then
-                dateTemp = dateTemp.AddDays(-1 * (iDayOfWeekJDLV - 1))
-            Else
-                dateTemp = dateTemp.AddDays(iDayOfWeekJDLV - 2)
-            End If
-
+            ' Weekday of that date counted from Monday (1) to Sunday (7): Monday to Thursday go
+            ' back to the Monday of their week, Friday to Sunday on to the next Monday.
             If dateTemp.DayOfWeek = 0 Then
                 iDayOfWeekJDLV = 7
             Else
-                iDayOfWeekJDLV = iDayOfWeek - 1
+                iDayOfWeekJDLV = dateTemp.DayOfWeek
+            End If
+            If iDayOfWeekJDLV <= 4 Then
+                dateTemp = dateTemp.AddDays(-1 * (iDayOfWeekJDLV - 1))
+            Else
+                dateTemp = dateTemp.AddDays(8 - iDayOfWeekJDLV)
+            End If
+
+            ' The requested weekday, again counted from Monday (1) to Sunday (7)
+            If iDayOfWeek = 0 Then
+                iDayOfWeekJDLV = 7
+            Else
+                iDayOfWeekJDLV = iDayOfWeek
             End If
             getFirstDayInWeek = dateTemp.AddDays(iDayOfWeekJDLV - 1)
         End If

@@ -5,7 +5,7 @@ Public Class classLinuxTimestamp
     End Function
 
     Public Shared Function getTimestamp() As Integer
-        Return getTimestamp(Now)
+        Return getTimestamp(Date.UtcNow)
     End Function
 
     ''' <summary>

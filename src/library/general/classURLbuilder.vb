@@ -101,13 +101,14 @@ Public Class classURLbuilder
 
         ' 10. Schritt:   Komplette Zeichenfolge trimmen
         If sText.Length > byMaxLength Then
+            ' ein eventuell halbgetrenntes Wort beseitigen (ein Trenner direkt nach dem Maximum zählt mit)
+            Dim intTemp As Integer = sText.LastIndexOf(chSpaceChar, byMaxLength)
+
             ' gesamte Zeichenfolge auf das Maximum kürzen (zur "Kontrolle")
             sText = sText.Substring(0, byMaxLength)
 
-            ' ein eventuell halbgetrenntes Wort beseitigen
-            Dim intTemp As Integer = sText.LastIndexOf(chSpaceChar)
             ' Cuts back to the last separator so no word is split. Without a separator the hard
-            ' cut stays. E.g. "ab_cd_ef" with maximum 5 gives "ab_cd", then "ab".
+            ' cut stays. E.g. "ab_cd_ef" with maximum 5 gives "ab_cd", with maximum 4 "ab".
             If intTemp >= 0 Then
                 sText = sText.Substring(0, intTemp)
             End If

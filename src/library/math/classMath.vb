@@ -198,7 +198,7 @@ Public Class classMath
 
 
         ' 10. Schritt:    Stellenergänzung durchführen (erforderliche Ausgabestellenlänge)
-        If byNecessaryOutputDigits > 0 AndAlso byNecessaryOutputDigits > sReturnValue.Length Then
+        If byNecessaryOutputDigits > 0 AndAlso byNecessaryOutputDigits > sReturnValue.Length AndAlso Not sReturnValue.StartsWith("ERR:") Then
 
 
             ' Stellen hinzufügen
@@ -454,14 +454,13 @@ Public Class classMath
 
                     ' EQV-Operation
                 Case "EQV"
-                    ' Appends the Boolean as text, "True" or "False", not as a digit.
-                    sReturnValue = sReturnValue & (iValue1 = iValue2)
+                    ' Equal digits give 1, others 0.
+                    sReturnValue = sReturnValue & If(iValue1 = iValue2, 1, 0)
 
                     ' IMP-Operation
                 Case "IMP"
-                    ' Not on an Integer is bitwise, so Not 0 = -1 and Not 1 = -2. Digits 1 and 0
-                    ' give "-2"; digits 0 and 1 give "-1".
-                    sReturnValue = sReturnValue & ((Not iValue1) Or iValue2)
+                    ' The negated digit is 1 - digit, so only digits 1 and 0 give 0.
+                    sReturnValue = sReturnValue & ((1 - iValue1) Or iValue2)
 
                     ' XOR-Operation
                 Case "XOR"

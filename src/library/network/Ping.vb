@@ -72,20 +72,26 @@ Public Class Ping
 #Region "Methoden"
 
     ''' <summary>
-    ''' Returns True if at least one reply succeeded. Counters and times are not reset here, so
-    ''' repeated calls add to them. Each attempt is followed by a 200 ms pause, including the last
-    ''' one.
+    ''' Returns True if at least one reply succeeded. Counters and times start anew with each call,
+    ''' so they describe the last series. Each attempt is followed by a 200 ms pause, including the
+    ''' last one.
     ''' </summary>
     Public Function send() As Boolean
 
         Dim bReturnValue As Boolean = False
-        Dim byLoopCount As Byte
+        Dim byLoopCount As Integer
         Dim ping_obj As New System.Net.NetworkInformation.Ping()
         Dim pingOptions As New System.Net.NetworkInformation.PingOptions()
         Dim reply As PingReply
         ' The upper bound is 32, so the payload is 33 bytes.
         Dim buffer(32) As Byte
 
+
+        byCountPingsSuccessfully = 0
+        byCountPingsOutOfTime = 0
+        iRequestTimeMinValue = Integer.MaxValue
+        iRequestTimeMaxValue = Integer.MinValue
+        iRequestTimeSum = 0
 
         ' Job starten
         For byLoopCount = 1 To byCountPings
@@ -121,6 +127,8 @@ Public Class Ping
             Thread.Sleep(200)
         Next
 
+
+        ping_obj.Dispose()
 
         ' Ergebnis zurückgeben
         Return bReturnValue

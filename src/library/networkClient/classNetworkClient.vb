@@ -24,6 +24,7 @@ Namespace library.networkClient
         Protected sHostname As String
         Protected iTCPport As Integer
         Protected objTCPclient As TcpClient
+        Protected objTCPstreamreader As StreamReader
 
         Protected bActiveEncryption As Boolean
         Protected sEncryptionKey As String
@@ -141,7 +142,7 @@ Namespace library.networkClient
                         sIP = sData(0)
 
                         If (sIP = "*") Or (sIP = "") Then _
-                            sIP = classNetworking.getIPaddressOfLocalhost.ToString
+                            sIP = classNetworking.getIPaddressOfLocalhost?.ToString
                     End If
 
                     Try
@@ -161,6 +162,7 @@ Namespace library.networkClient
                     Try
 
                         objTCPclient = New TcpClient(sIP, iPort)
+                        objTCPstreamreader = Nothing
 
                         sHostname = sIP
                         iTCPport = iPort
@@ -255,7 +257,8 @@ Namespace library.networkClient
 
                 If objTCPclient.Connected Then
 
-                    Dim objTCPstreamreader As New StreamReader(objTCPclient.GetStream)
+                    ' One reader per connection, as it may already hold the next lines in its buffer
+                    If objTCPstreamreader Is Nothing Then objTCPstreamreader = New StreamReader(objTCPclient.GetStream)
                     Dim sTCPread As String = objTCPstreamreader.ReadLine()
 
                     If sTCPread Is Nothing Then
@@ -272,9 +275,9 @@ Namespace library.networkClient
                             If classRijndael128Encryption.decryptString(sMessage, sMessage, sEncryptionKey) Then
                                 setConsoleAndLogMessage(enumDebugModes.debmExtended, 0, "Empfangen vom Server (verschlüsselt): " & sMessage, 1, enumLogFileLineStyles.lfltSimpleLine)
                             Else
+                                ' The line stays encrypted: an answer that does not decrypt is refused
+                                iErrorcode = 931
                                 setConsoleAndLogMessage(enumDebugModes.debmExtended, 0, "Empfangen vom Server (doch unverschlüsselt): " & sMessage, 1, enumLogFileLineStyles.lfltSimpleLine)
-                                bActiveEncryption = False
-                                sEncryptionKey = Nothing
                             End If
                         Else
                             setConsoleAndLogMessage(enumDebugModes.debmExtended, 0, "Empfangen vom Server: " & sMessage, 1, enumLogFileLineStyles.lfltSimpleLine)

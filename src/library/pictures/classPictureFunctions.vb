@@ -168,15 +168,17 @@ Namespace library.pictures
             Try
                 enumImageFormat = getImageFormat(objBitmap)
 
-                If Not (enumImageFormat.Equals(ImageFormat.Exif) Or _
+                ' These formats have no encoder, so such a bitmap is stored as PNG
+                If (enumImageFormat.Equals(ImageFormat.Exif) Or _
                         enumImageFormat.Equals(ImageFormat.MemoryBmp) Or _
                         enumImageFormat.Equals(ImageFormat.Icon)) Then
-
-                    objBitmap.Save(objMemoryStream, enumImageFormat)
-
-                    objMemoryStream.Flush()
-                    objMemoryStream.Seek(0, SeekOrigin.Begin)
+                    enumImageFormat = ImageFormat.Png
                 End If
+
+                objBitmap.Save(objMemoryStream, enumImageFormat)
+
+                objMemoryStream.Flush()
+                objMemoryStream.Seek(0, SeekOrigin.Begin)
 
             Catch ex As Exception
                 objMemoryStream = Nothing

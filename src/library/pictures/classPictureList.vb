@@ -562,6 +562,12 @@ Namespace library.pictures
 
                         bEnd = True
 
+                    ElseIf objXMLreader.NodeType = XmlNodeType.EndElement Then
+
+                        ' The end of the list: step past it, as the serializer expects
+                        objXMLreader.Read()
+                        bEnd = True
+
                     ElseIf objXMLreader.NodeType = XmlNodeType.Element Then
 
                         If objXMLreader.LocalName = "picture" Then
@@ -575,14 +581,14 @@ Namespace library.pictures
                                 ' is still added.
                                 objEntry.sPicture = objXMLreader.GetAttribute("data")
 
+                                ' A key that is missing or unparsable gives the next free ID
+                                iKey = Me.getNextID
+
                                 Try
 
                                     sKey = objXMLreader.GetAttribute("key")
 
-                                    ' iKey is not reset for each element. A key that is missing,
-                                    ' one character long or unparsable leaves iKey at the previous
-                                    ' element's value, or 0 before the first.
-                                    If sKey.Length > 1 Then
+                                    If sKey.Length > 0 Then
 
                                         ' Keys starting with "#" go through classMath; all other
                                         ' keys go through CInt.
@@ -630,6 +636,11 @@ Namespace library.pictures
                     End If
 
                 Loop Until bEnd = True
+
+            Else
+
+                ' An empty list has no end element: step past it
+                objXMLreader.Read()
 
             End If
 

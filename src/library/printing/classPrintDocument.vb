@@ -256,6 +256,13 @@ Namespace library.printing
                 objTextToPrintCurrently = New StringBuilder
                 sglTextheight = objTextblock.objFont.GetHeight(objE.Graphics)
 
+                ' A new block without room for its first line on this page starts on the next page
+                If Me.bCurrentTextblockInProcess = False AndAlso Me.sglY + sglTextheight > objE.MarginBounds.Bottom - ushSpaceBetweenBorderAndText Then
+                    Me.bCurrentTextblockInProcess = True
+                    objE.HasMorePages = True
+                    Return True
+                End If
+
                 'Beim Aufruf der Funktion wird für den Textblock immer mindestens eine Zeile ausgegeben
                 Me.bCurrentTextblockInProcess = True
 
@@ -349,7 +356,8 @@ Namespace library.printing
                         If Me.objTextToPrint.Length > 0 Then
 
                             ' HasMorePages is touched only when the page fills. A block that ends
-                            ' exactly there reports no more pages.
+                            ' exactly there reports no more pages; a following block then finds
+                            ' no room for its first line and asks for the next page.
                             objE.HasMorePages = True
 
                         Else

@@ -536,7 +536,8 @@ Public Class classRegistryLog
 
     If iVID <= 0 Then iVID += 1
 
-    ushID = getIDofLastEntry() + iVID
+    ' Wrapped within the slots before it is stored, as the sum may be below 1
+    ushID = CUShort((getIDofLastEntry() + iVID - 1 + ushCountEntriesInLog) Mod ushCountEntriesInLog + 1)
 
     checkID(ushID)
 

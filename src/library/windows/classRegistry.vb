@@ -56,7 +56,9 @@ Namespace library.windows
         Public Shared Function existsKey(ByVal sRegistryPath As String) As Boolean
             Dim retValue As Boolean = False
 
-            If Not openKey(sRegistryPath) Is Nothing Then retValue = True
+            Dim objKey As Microsoft.Win32.RegistryKey = openKey(sRegistryPath)
+
+            If Not objKey Is Nothing Then retValue = True : objKey.Close()
             Return retValue
         End Function
 
@@ -248,7 +250,7 @@ Namespace library.windows
 
         ''' <summary>
         ''' A multi-string comes back as stored. A plain string comes back as a one-element array,
-        ''' except on the Win32Windows platform, where it is split at Cr. This mirrors
+        ''' except on the Win32Windows platform, where it is split at CrLf. This mirrors
         ''' setStringArrayValue storing CrLf-joined text there.
         ''' </summary>
         Public Shared Function getStringArrayValue(ByVal sRegistryPath As String, ByVal sName As String) As String()
@@ -263,7 +265,7 @@ Namespace library.windows
                 If strValueType.ToLower = "System.String".ToLower Then
                     sValue = CStr(objRegistryValue)
                     If Environment.OSVersion.Platform = PlatformID.Win32Windows Then
-                        retValue = sValue.Split(ControlChars.Cr)
+                        retValue = sValue.Split(New String() {ControlChars.CrLf}, StringSplitOptions.None)
                     Else
                         ReDim retValue(0)
                         retValue(0) = sValue

@@ -88,9 +88,8 @@ Public Class classWindowsEventLog
                                   Optional ByVal objEventType As _
                                     EventLogEntryType = _
                                       EventLogEntryType.Information) As Boolean
-    ' Passes the application name as the log name as well, so a new source is registered in a log
-    ' named after the application and _sLogName plays no part here.
-    Return addEntryOnIndividualLog(_sApplicationName, _sApplicationName, sMessageText, objEventType)
+    ' A new source is registered in the log of this instance, "Application" by default.
+    Return addEntryOnIndividualLog(_sApplicationName, _sLogName, sMessageText, objEventType)
   End Function
   Public Shared Sub deleteIndividualLog(ByVal sLogName As String)
     ' Exceptions from Delete, such as for an unknown log name, are not caught here, unlike in the
@@ -98,7 +97,8 @@ Public Class classWindowsEventLog
     System.Diagnostics.EventLog.Delete(sLogName)
   End Sub
   Public Sub deleteIndividualLog()
-    System.Diagnostics.EventLog.Delete(_sLogName)
+    ' The shared Application log is no individual log of this instance and stays
+    If _sLogName <> "Application" Then System.Diagnostics.EventLog.Delete(_sLogName)
   End Sub
 #End Region
 End Class

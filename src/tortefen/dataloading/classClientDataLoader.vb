@@ -77,10 +77,16 @@ Public Class classClientDataLoader
     ''' <summary>
     ''' Runs on the thread pool thread that executed workingTask, not on the form's thread. The
     ''' result handler must therefore marshal itself before touching controls. EndInvoke rethrows
-    ''' any exception raised inside workingTask.
+    ''' any exception raised inside workingTask; it becomes a failed result with its message, as
+    ''' nothing on this thread could catch it.
     ''' </summary>
     Public Sub endASyncProcess(ByVal objAsyncResult As IAsyncResult)
-        objResult = objWorkingTaskHandler.EndInvoke(objAsyncResult)
+        Try
+            objResult = objWorkingTaskHandler.EndInvoke(objAsyncResult)
+        Catch ex As Exception
+            objResult = New classResultOfClientDataLoader
+            objResult.Message = ex.Message
+        End Try
         If objEvaluateResultHandler IsNot Nothing Then
             objEvaluateResultHandler.Invoke()
         End If

@@ -114,7 +114,8 @@ Public Class classDataLoadingClient
 
     ''' <summary>
     ''' Sends one command over the encrypted line and takes its answer. Returns 1 for answer 1,
-    ''' 931 when the line is or becomes unencrypted, 941 for answer 941, else 911, 912 or 913.
+    ''' 931 when the line is unencrypted or the answer does not decrypt, 941 for answer 941, else
+    ''' 911, 912 or 913.
     ''' </summary>
     Private Function exchangeEncryptedMessage(ByVal sMessage As String, ByRef objAnswer As classMessageLineAnswer) As Short
         Dim shReturnCode As Short
@@ -126,8 +127,6 @@ Public Class classDataLoadingClient
         shReturnCode = exchangeMessage(sMessage, objAnswer)
         If shReturnCode <> 1 Then
             Return shReturnCode
-        ElseIf Not bActiveEncryption Then
-            Return 931
         End If
 
         Select Case objAnswer.getAnswerNumber()
@@ -140,16 +139,20 @@ Public Class classDataLoadingClient
     End Function
 
     ''' <summary>
-    ''' Sends one line and reads the answer. Returns 1, 912 (send failed), 911 (nothing received)
-    ''' or 913 (no valid answer line).
+    ''' Sends one line and reads the answer. Returns 1, 912 (send failed), 911 (nothing received),
+    ''' 931 (answer not encrypted on the encrypted line) or 913 (no valid answer line).
     ''' </summary>
     Private Function exchangeMessage(ByVal sMessage As String, ByRef objAnswer As classMessageLineAnswer) As Short
         Dim sAnswer As String = Nothing
+        Dim shReceived As Short
 
         If sendMessage(sMessage) <> 1 Then
             Return 912
         End If
-        If receiveMessage(sAnswer) <> 1 Then
+        shReceived = receiveMessage(sAnswer)
+        If shReceived = 931 Then
+            Return 931
+        ElseIf shReceived <> 1 Then
             Return 911
         End If
 

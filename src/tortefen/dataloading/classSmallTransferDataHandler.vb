@@ -327,7 +327,7 @@ Namespace tortefen.dataloading
                 objMemoryStream = New MemoryStream()
 
                 ' Create the XmlTextWriter instance
-                objXmlTextWriter = New XmlTextWriter(objMemoryStream, Encoding.UTF8)
+                objXmlTextWriter = New XmlTextWriter(objMemoryStream, New UTF8Encoding(False))
                 objXmlTextWriter.Formatting = Formatting.None
                 objXmlTextWriter.Formatting = Formatting.Indented
                 objXmlTextWriter.IndentChar = CChar(" ")
@@ -348,8 +348,8 @@ Namespace tortefen.dataloading
                 ' its store, once serialization has occurred.
                 objXmlTextWriter.Flush()
 
-                ' Convert the memory stream to a string
-                Return Encoding.UTF8.GetString(objMemoryStream.GetBuffer())
+                ' Convert the written part of the memory stream to a string
+                Return Encoding.UTF8.GetString(objMemoryStream.ToArray())
             End Function
 
             ''' <summary>Serializes the object to a specific XML file</summary>
@@ -567,6 +567,7 @@ Namespace tortefen.dataloading
                 Catch ex As Exception
                     ' Return the default settings
                 End Try
+                objTextReader.Close()
 
                 ' Give back the success state
                 Return bIsLoaded
@@ -2786,9 +2787,8 @@ Namespace tortefen.dataloading
                                             ' The part after the prefix follows the same rules as
                                             ' the ID setters. Text starting with # goes through
                                             ' classMath with the # included, and anything else
-                                            ' must be a decimal for CInt. A single character is
-                                            ' not parsed, and the ID stays -1.
-                                            If sCode.Length > 1 Then
+                                            ' must be a decimal for CInt, also a single digit.
+                                            If sCode.Length > 0 Then
                                                 If sCode.Substring(0, 1) = "#" Then
                                                     Dim iCode As Integer
 
@@ -2817,7 +2817,7 @@ Namespace tortefen.dataloading
 
                                                 sCode = Value.Substring(sIdent.Length)
 
-                                                If sCode.Length > 1 Then
+                                                If sCode.Length > 0 Then
                                                     If sCode.Substring(0, 1) = "#" Then
                                                         Dim iCode As Integer
 
@@ -2847,7 +2847,7 @@ Namespace tortefen.dataloading
 
                                                 sCode = Value.Substring(sIdent.Length)
 
-                                                If sCode.Length > 1 Then
+                                                If sCode.Length > 0 Then
                                                     If sCode.Substring(0, 1) = "#" Then
                                                         Dim iCode As Integer
 
@@ -2971,7 +2971,7 @@ Namespace tortefen.dataloading
                         Dim i As Integer
 
                         If Me.getEntryType() = classFolderInHierarchy.enumFolderInHierarchyType.fihtFolder Then
-                            If Not objSubFolder Is Nothing Then
+                            If Not objSubFolder Is Nothing AndAlso Not objSubFolder.objFolderContent Is Nothing Then
                                 ReDim arriReturn(objSubFolder.objFolderContent.Length - 1)
 
                                 For i = 1 To objSubFolder.objFolderContent.Length
@@ -2988,7 +2988,7 @@ Namespace tortefen.dataloading
                         Dim i As Integer
 
                         If Me.getEntryType() = classFolderInHierarchy.enumFolderInHierarchyType.fihtFolder Then
-                            If Not objSubFolder Is Nothing Then
+                            If Not objSubFolder Is Nothing AndAlso Not objSubFolder.objFolderContent Is Nothing Then
                                 ReDim sReturn(objSubFolder.objFolderContent.Length - 1)
 
                                 For i = 1 To objSubFolder.objFolderContent.Length
@@ -3473,10 +3473,8 @@ Namespace tortefen.dataloading
                 End Function
 
                 ''' <summary>
-                ''' The ID is written in decimal after the prefix, so the setter reads it with CInt.
-                ''' A one-digit ID such as 5 gives a code of one character, which the setter does
-                ''' not parse. That entry ends with no target, and it is still added because an
-                ''' entry with nothing set passes isGuilty.
+                ''' The ID is written in decimal after the prefix, so the setter reads it with CInt,
+                ''' a one-digit ID such as 5 too.
                 ''' </summary>
                 Public Function addSeperatorToContent(ByVal iDecLinkID As Integer) As Byte
                     Dim objEntry As New classContentOfFolderInHierarchy()
@@ -4272,8 +4270,8 @@ Namespace tortefen.dataloading
                     objMemoryStream.Flush()
                     objMemoryStream.Seek(2, SeekOrigin.Begin)
 
-                    ' Convert the memory stream to a string
-                    sReturn = Encoding.UTF8.GetString(objMemoryStream.GetBuffer())
+                    ' Convert the written part of the memory stream to a string
+                    sReturn = Encoding.UTF8.GetString(objMemoryStream.ToArray())
 
                     Return sReturn
                 End Function
@@ -4469,6 +4467,7 @@ Namespace tortefen.dataloading
                     Catch ex As Exception
                         ' Return the default settings
                     End Try
+                    objTextReader.Close()
 
                     ' Give back the success state
                     Return bIsLoaded

@@ -188,8 +188,9 @@ Namespace tortefen.methodes
 
                 Dim lstDirectories As List(Of String) = classRegistryHandler.CreatedDirectories
                 lstDirectories.Reverse()
+                ' A folder that is not empty or in use stays; the others and the program data go
                 For Each sDirectory As String In lstDirectories
-                    Directory.Delete(sDirectory)
+                    Try : Directory.Delete(sDirectory) : Catch : End Try
                 Next
                 If bUpdateMode = False Then : classRegistryHandler.deleteProgramData() : End If
             Catch ex As Exception
@@ -218,8 +219,9 @@ Namespace tortefen.methodes
 
                 Dim lstDirectories As List(Of String) = classRegistryHandler.CreatedDirectories
                 lstDirectories.Reverse()
+                ' A folder that is not empty or in use stays; the others and the program data go
                 For Each sDirectory As String In lstDirectories
-                    Directory.Delete(sDirectory)
+                    Try : Directory.Delete(sDirectory) : Catch : End Try
                 Next
                 classRegistryHandler.deleteProgramData()
             Catch ex As Exception

@@ -70,6 +70,7 @@ Public	Class  classModuleThread
 	Public	Shared	Sub	executeModuleF0103()
 		Dim	frmModule	As New frmModuleKLUsearchform(enumBrowserType.brwstDefault)
 		frmModule.ShowDialog()
+		frmModule.Dispose()
 	End Sub
 
 	Public	Shared	Sub	executeModuleF0201()

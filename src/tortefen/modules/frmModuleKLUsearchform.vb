@@ -36,10 +36,6 @@ Public Class	frmModuleKLUsearchform
 
 		btnCloseForm		= createButtonInCommandBar("btnCloseForm", 0, imgCloseFormButtonSymbol)
 
-		' Load sets the browser type to brwstDefault, replacing the value given to the
-		' constructor.
-		Me.objBrowserType		= enumBrowserType.brwstDefault
-
 	End Sub
 
 	Private	Sub frmModuleKLUsearchform_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown

@@ -107,9 +107,9 @@ Public Class classFilesInUserProfileHandler
         Return classPath.normalizePathInWindowsStyle(classPath.normalizePathInWindowsStyle(getDaldaTroLocalDataPath, True) & classBaseData.ProgName, False)
     End Function
     ''' <summary>
-    ''' Builds &lt;install dir&gt;\&lt;user&gt;_transferData.dat unless the user name appears in the
-    ''' install path after its first character. IndexOf returns -1 when the name is absent and 0
-    ''' when it sits at the very start, and both cases add the prefix. The comparison is
+    ''' Builds &lt;install dir&gt;\&lt;user&gt;_transferData.dat unless the user name is one of the
+    ''' folder names of the install path. IndexOf returns -1 when the name is absent, and the
+    ''' prefix is added. The comparison is
     ''' culture-sensitive and case-sensitive. Examples: C:\Users\&lt;user&gt;\Prog gives
     ''' C:\Users\&lt;user&gt;\Prog\transferData.dat, and C:\Prog gives
     ''' C:\Prog\&lt;user&gt;_transferData.dat.
@@ -119,7 +119,7 @@ Public Class classFilesInUserProfileHandler
 
         sPathOfFile = classRegistryHandler.InstallDirectory()
         sPathOfFile = classPath.normalizePathInWindowsStyle(sPathOfFile, True)
-        If sPathOfFile.IndexOf(Environment.UserName) <= 0 Then
+        If sPathOfFile.IndexOf("\" & Environment.UserName & "\") <= 0 Then
             sPathOfFile = sPathOfFile & Environment.UserName & "_"
         End If
         sPathOfFile = sPathOfFile & constSubPathTransferData & ".dat"
@@ -135,7 +135,7 @@ Public Class classFilesInUserProfileHandler
 
         sPathOfFile = classRegistryHandler.InstallDirectory()
         sPathOfFile = classPath.normalizePathInWindowsStyle(sPathOfFile, True)
-        If sPathOfFile.IndexOf(Environment.UserName) <= 0 Then
+        If sPathOfFile.IndexOf("\" & Environment.UserName & "\") <= 0 Then
             sPathOfFile = sPathOfFile & Environment.UserName & "_"
         End If
         sPathOfFile = sPathOfFile & constSubPathActiveHierarchy & ".dat"

@@ -885,6 +885,7 @@ Namespace tortefen.settings
             Dim strText As String
 
             strText = readValueFromCombinedValue(sInfoBlock, sKey)
+            sInfoBlock = classBase64Encoding.convertUTF8textFromBase64(sInfoBlock)
 
             If Not (strText Is Nothing) Then
                 sInfoBlock = sInfoBlock.Replace("<" & sKey & ">" & strText & "<" & sKey & "/>", "")
