@@ -30,7 +30,7 @@ Namespace library.crypto
         ''' Ids are UShort values handed out from 1 upward; the id getters and convertHexIDtoDecID
         ''' use 0 to mean "no id", so a lookup of 0 finds nothing unless a key was stored under 0.
         ''' </summary>
-        Protected c As Dictionary(Of UShort, classKey)
+        Protected _dicKeys As Dictionary(Of UShort, classKey)
 
 #End Region
 
@@ -42,7 +42,7 @@ Namespace library.crypto
         Public Sub New()
 
             ' initials vars
-            c = New Dictionary(Of UShort, classKey)
+            _dicKeys = New Dictionary(Of UShort, classKey)
         End Sub
 
 #End Region
@@ -63,24 +63,24 @@ Namespace library.crypto
         '@Description("Converts a hexadecimal id to a decimal one.") _
         '@FunctionType("private") _
         '@IsOverloaded("0") _
-        Protected Shared Function convertHexIDtoDecID(ushHexID As String) As UShort
+        Protected Shared Function convertHexIDtoDecID(sHexID As String) As UShort
 
-            Dim u As UShort
-            Dim s As String
+            Dim ushDecID As UShort
+            Dim sDecID As String
 
             ' build return value
-            s = convertNumberingSystem(ushHexID, enumMathNotationPositionalSystems.mnps16_hexadecimal, enumMathNotationPositionalSystems.mnps10_decimal, 0)
+            sDecID = convertNumberingSystem(sHexID, enumMathNotationPositionalSystems.mnps16_hexadecimal, enumMathNotationPositionalSystems.mnps10_decimal, 0)
             ' A converted value that CUShort cannot take, such as an empty string or a number
             ' above 65535, becomes 0 instead of raising an error.
             Try
-                u = CUShort(s)
+                ushDecID = CUShort(sDecID)
 
             Catch ex As Exception
-                u = 0
+                ushDecID = 0
             End Try
 
             ' set return value
-            convertHexIDtoDecID = u
+            convertHexIDtoDecID = ushDecID
         End Function
 
         '@Description("Searched for a free key id.") _
@@ -94,7 +94,7 @@ Namespace library.crypto
 
             uReturnValue = 0
             For i As UShort = 1 To &HFFFF
-                If Not c.ContainsKey(i) Then
+                If Not _dicKeys.ContainsKey(i) Then
                     uReturnValue = i
                     Exit For
                 End If
@@ -143,13 +143,13 @@ Namespace library.crypto
             bReturnValue = False
 
             ' checks existence
-            If Not c.ContainsKey(ushDecID) Then
+            If Not _dicKeys.ContainsKey(ushDecID) Then
 
                 ' create and add the new key
                 oNewkey = New classKey(sKey)
                 ' Dictionary.Add throws on a duplicate id; the ContainsKey check turns that into a
                 ' False result and leaves the existing key unchanged.
-                c.Add(ushDecID, oNewkey)
+                _dicKeys.Add(ushDecID, oNewkey)
                 bReturnValue = True
             End If
 
@@ -168,7 +168,7 @@ Namespace library.crypto
             bReturnValue = False
 
             ' check key
-            If c.ContainsKey(ushDecID) Then
+            If _dicKeys.ContainsKey(ushDecID) Then
 
                 bReturnValue = True
             End If
@@ -203,7 +203,7 @@ Namespace library.crypto
             bReturnValue = False
 
             ' checks key
-            If c(ushDecID).isKeyGuilty Then
+            If _dicKeys(ushDecID).isKeyGuilty Then
 
                 bReturnValue = True
             End If
@@ -239,7 +239,7 @@ Namespace library.crypto
             uReturnValue = 0
 
             ' initialize enumerator (reset + move to first element)
-            enumerator = c.Keys.GetEnumerator()
+            enumerator = _dicKeys.Keys.GetEnumerator()
             ' The enumerator is held as the non-generic IEnumerator, so it is boxed once and every
             ' MoveNext advances that same boxed copy through the loop.
             enumerator.Reset()
@@ -248,7 +248,7 @@ Namespace library.crypto
             enumerator.MoveNext()
 
             ' check position
-            For i As UShort = 1 To CUShort(c.Count)
+            For i As UShort = 1 To CUShort(_dicKeys.Count)
 
                 ' check position
                 If i >= ushPosition Then
@@ -303,19 +303,19 @@ Namespace library.crypto
             uReturnValue = 0
 
             ' initialize enumerator (reset + move to first element)
-            enumerator = c.Keys.GetEnumerator()
+            enumerator = _dicKeys.Keys.GetEnumerator()
             enumerator.Reset()
             enumerator.MoveNext()
 
             ' check guilty record
             uCounter = 0
-            For i As UShort = 1 To CUShort(c.Count)
+            For i As UShort = 1 To CUShort(_dicKeys.Count)
 
                 ' get key-id
                 uKeyID = CUShort(enumerator.Current)
 
                 ' checks if key is guilty
-                If c(uKeyID).isKeyGuilty Then
+                If _dicKeys(uKeyID).isKeyGuilty Then
                     uCounter += 1US
                 End If
 
@@ -458,7 +458,7 @@ Namespace library.crypto
         Public Function countKeys() As UShort
 
             ' set return value (without handling errors) 
-            countKeys = CUShort(c.Count)
+            countKeys = CUShort(_dicKeys.Count)
         End Function
 
         '@Description("Returns guilty keys count") _
@@ -472,19 +472,19 @@ Namespace library.crypto
             Dim enumerator As System.Collections.IEnumerator
 
             ' initialize enumerator (reset + move to first element)
-            enumerator = c.Keys.GetEnumerator()
+            enumerator = _dicKeys.Keys.GetEnumerator()
             enumerator.Reset()
             enumerator.MoveNext()
 
             ' start the loop
             uCounter = 0
-            For i As UShort = 1 To CUShort(c.Count)
+            For i As UShort = 1 To CUShort(_dicKeys.Count)
 
                 ' get key-id
                 uKeyID = CUShort(enumerator.Current)
 
                 ' checks if key is guilty
-                If c(uKeyID).isKeyGuilty Then
+                If _dicKeys(uKeyID).isKeyGuilty Then
                     uCounter += 1US
                 End If
 
@@ -509,10 +509,10 @@ Namespace library.crypto
             sReturnValue = Nothing
 
             ' check existence
-            If c.ContainsKey(ushDecID) Then
+            If _dicKeys.ContainsKey(ushDecID) Then
 
                 ' gets key content
-                sReturnValue = c(ushDecID).Key
+                sReturnValue = _dicKeys(ushDecID).Key
             End If
 
             ' set return value
@@ -543,10 +543,10 @@ Namespace library.crypto
             bReturnValue = False
 
             ' check existence
-            If c.ContainsKey(ushDecID) Then
+            If _dicKeys.ContainsKey(ushDecID) Then
 
                 ' sets key content
-                c(ushDecID).Key = sKey
+                _dicKeys(ushDecID).Key = sKey
                 bReturnValue = True
             End If
 

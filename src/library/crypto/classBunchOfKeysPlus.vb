@@ -1,4 +1,3 @@
-Imports daldatro.library.math
 Imports daldatro.library.application
 
 Namespace library.crypto
@@ -68,12 +67,7 @@ Namespace library.crypto
         ''' <returns>successful?</returns>
         ''' <remarks></remarks>
         Public Overloads Overrides Function addKey(ByVal ushDecID As UInt16, ByVal sKey As String) As Boolean
-            Dim bolRet As Boolean
-
-            bolRet = False
-            bolRet = Me.addKey(ushDecID, sKey, Nothing, Nothing)
-
-            Return (bolRet)
+            Return (Me.addKey(ushDecID, sKey, Nothing, Nothing))
         End Function
 
         ''' <summary>
@@ -187,7 +181,7 @@ Namespace library.crypto
             Dim bolRet As Boolean
 
             bolRet = False
-            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty Then
+            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso Me._dicobjKeys.Item(ushDecID).isKeyGuilty Then
                 bolRet = True
             End If
 
@@ -215,7 +209,7 @@ Namespace library.crypto
             Dim bolRet As Boolean
 
             bolRet = False
-            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(sProgramVersion) Then
+            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso Me._dicobjKeys.Item(ushDecID).isKeyGuilty(sProgramVersion) Then
                 bolRet = True
             End If
 
@@ -244,7 +238,7 @@ Namespace library.crypto
             Dim bolRet As Boolean
 
             bolRet = False
-            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(objProgramVersion) Then
+            If Me._dicobjKeys.ContainsKey(ushDecID) AndAlso Me._dicobjKeys.Item(ushDecID).isKeyGuilty(objProgramVersion) Then
                 bolRet = True
             End If
 
@@ -303,7 +297,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getDecID(ushPosition)
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -329,7 +323,7 @@ Namespace library.crypto
             ushGuiltyKeysFound = 0
             For ushID = 1 To Me._dicobjKeys.Count
                 ushDecID = enumKeys.Current
-                If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty Then
+                If Me._dicobjKeys.Item(ushDecID).isKeyGuilty Then
                     ushGuiltyKeysFound = ushGuiltyKeysFound + 1
                 End If
                 If ushGuiltyKeysFound >= ushPosition Then
@@ -355,7 +349,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getGuiltyDecID(ushPosition)
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -382,7 +376,7 @@ Namespace library.crypto
             ushGuiltyKeysFound = 0
             For ushID = 1 To Me._dicobjKeys.Count
                 ushDecID = enumKeys.Current
-                If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(sProgramVersion) Then
+                If Me._dicobjKeys.Item(ushDecID).isKeyGuilty(sProgramVersion) Then
                     ushGuiltyKeysFound = ushGuiltyKeysFound + 1
                 End If
                 If ushGuiltyKeysFound >= ushPosition Then
@@ -409,7 +403,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getGuiltyDecID(ushPosition, sProgramVersion)
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -436,7 +430,7 @@ Namespace library.crypto
             ushGuiltyKeysFound = 0
             For ushID = 1 To Me._dicobjKeys.Count
                 ushDecID = enumKeys.Current
-                If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(objProgramVersion) Then
+                If Me._dicobjKeys.Item(ushDecID).isKeyGuilty(objProgramVersion) Then
                     ushGuiltyKeysFound = ushGuiltyKeysFound + 1
                 End If
                 If ushGuiltyKeysFound >= ushPosition Then
@@ -463,7 +457,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getGuiltyDecID(ushPosition, objProgramVersion)
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -476,17 +470,17 @@ Namespace library.crypto
         ''' <remarks></remarks>
         Public Function getDecIDRandomized() As UInt16
             Dim objRND As Random
-            Dim shPosition As Integer
+            Dim iPosition As Integer
             Dim ushDecID As UInt16
 
             objRND = New Random(CType(Date.Now.Ticks Mod Integer.MaxValue, Integer))
             Do
-                shPosition = objRND.Next(1, CType(Me.countKeys, Integer) + 1)
-                ushDecID = Me.getDecID(CType(shPosition, UInt16))
+                iPosition = objRND.Next(1, CType(Me.countKeys, Integer) + 1)
+                ushDecID = Me.getDecID(CType(iPosition, UInt16))
                 If ushDecID <= 0 Then
-                    shPosition = 0
+                    iPosition = 0
                 End If
-            Loop While shPosition < 0
+            Loop While iPosition < 0
 
             Return (ushDecID)
         End Function
@@ -503,7 +497,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getDecIDRandomized
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -516,17 +510,17 @@ Namespace library.crypto
         ''' <remarks></remarks>
         Public Function getGuiltyDecIDRandomized() As UInt16
             Dim objRND As Random
-            Dim shPosition As Integer
+            Dim iPosition As Integer
             Dim ushDecID As UInt16
 
             objRND = New Random(CType(Date.Now.Ticks Mod Integer.MaxValue, Integer))
             Do
-                shPosition = objRND.Next(1, CType(Me.countGuiltyKeys, Integer) + 1)
-                ushDecID = Me.getGuiltyDecID(CType(shPosition, UInt16))
+                iPosition = objRND.Next(1, CType(Me.countGuiltyKeys, Integer) + 1)
+                ushDecID = Me.getGuiltyDecID(CType(iPosition, UInt16))
                 If ushDecID <= 0 Then
-                    shPosition = 0
+                    iPosition = 0
                 End If
-            Loop While shPosition < 0
+            Loop While iPosition < 0
 
             Return (ushDecID)
         End Function
@@ -543,7 +537,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getGuiltyDecIDRandomized
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -557,17 +551,17 @@ Namespace library.crypto
         ''' <remarks></remarks>
         Public Function getGuiltyDecIDRandomized(ByVal sProgramVersion As String) As UInt16
             Dim objRND As Random
-            Dim shPosition As Integer
+            Dim iPosition As Integer
             Dim ushDecID As UInt16
 
             objRND = New Random(CType(Date.Now.Ticks Mod Integer.MaxValue, Integer))
             Do
-                shPosition = objRND.Next(1, CType(Me.countGuiltyKeys(sProgramVersion), Integer) + 1)
-                ushDecID = Me.getGuiltyDecID(CType(shPosition, UInt16), sProgramVersion)
+                iPosition = objRND.Next(1, CType(Me.countGuiltyKeys(sProgramVersion), Integer) + 1)
+                ushDecID = Me.getGuiltyDecID(CType(iPosition, UInt16), sProgramVersion)
                 If ushDecID <= 0 Then
-                    shPosition = 0
+                    iPosition = 0
                 End If
-            Loop While shPosition < 0
+            Loop While iPosition < 0
 
             Return (ushDecID)
         End Function
@@ -585,7 +579,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getGuiltyDecIDRandomized(sProgramVersion)
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -599,17 +593,17 @@ Namespace library.crypto
         ''' <remarks></remarks>
         Public Function getGuiltyDecIDRandomized(ByVal objProgramVersion As classProgramVersion) As UInt16
             Dim objRND As Random
-            Dim shPosition As Integer
+            Dim iPosition As Integer
             Dim ushDecID As UInt16
 
             objRND = New Random(CType(Date.Now.Ticks Mod Integer.MaxValue, Integer))
             Do
-                shPosition = objRND.Next(1, CType(Me.countGuiltyKeys(objProgramVersion), Integer) + 1)
-                ushDecID = Me.getGuiltyDecID(CType(shPosition, UInt16), objProgramVersion)
+                iPosition = objRND.Next(1, CType(Me.countGuiltyKeys(objProgramVersion), Integer) + 1)
+                ushDecID = Me.getGuiltyDecID(CType(iPosition, UInt16), objProgramVersion)
                 If ushDecID <= 0 Then
-                    shPosition = 0
+                    iPosition = 0
                 End If
-            Loop While shPosition < 0
+            Loop While iPosition < 0
 
             Return (ushDecID)
         End Function
@@ -627,7 +621,7 @@ Namespace library.crypto
             sRet = Nothing
             ushDecID = Me.getGuiltyDecIDRandomized(objProgramVersion)
             If ushDecID > 0 Then
-                sRet = classMath.convertNumberingSystem(CStr(ushDecID), 10, 16, 0)
+                sRet = convertDecIDtoHexID(ushDecID)
             End If
 
             Return (sRet)
@@ -659,7 +653,7 @@ Namespace library.crypto
             ushGuiltyKeys = 0
             For ushID = 1 To Me._dicobjKeys.Count
                 ushDecID = enumKeys.Current
-                If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty Then
+                If Me._dicobjKeys.Item(ushDecID).isKeyGuilty Then
                     ushGuiltyKeys = ushGuiltyKeys + 1
                 End If
                 enumKeys.MoveNext()
@@ -686,7 +680,7 @@ Namespace library.crypto
             ushGuiltyKeys = 0
             For ushID = 1 To Me._dicobjKeys.Count
                 ushDecID = enumKeys.Current
-                If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(sProgramVersion) Then
+                If Me._dicobjKeys.Item(ushDecID).isKeyGuilty(sProgramVersion) Then
                     ushGuiltyKeys = ushGuiltyKeys + 1
                 End If
                 enumKeys.MoveNext()
@@ -713,7 +707,7 @@ Namespace library.crypto
             ushGuiltyKeys = 0
             For ushID = 1 To Me._dicobjKeys.Count
                 ushDecID = enumKeys.Current
-                If DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).isKeyGuilty(objProgramVersion) Then
+                If Me._dicobjKeys.Item(ushDecID).isKeyGuilty(objProgramVersion) Then
                     ushGuiltyKeys = ushGuiltyKeys + 1
                 End If
                 enumKeys.MoveNext()
@@ -732,7 +726,7 @@ Namespace library.crypto
             Dim sRet As String = Nothing
 
             If Me._dicobjKeys.ContainsKey(ushDecID) Then
-                sRet = DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).Key
+                sRet = Me._dicobjKeys.Item(ushDecID).Key
             End If
 
             Return (sRet)
@@ -761,7 +755,7 @@ Namespace library.crypto
             bolRet = False
 
             If Me._dicobjKeys.ContainsKey(ushDecID) Then
-                DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).Key = sKey
+                Me._dicobjKeys.Item(ushDecID).Key = sKey
                 bolRet = True
             End If
 
@@ -789,7 +783,7 @@ Namespace library.crypto
             Dim objRet As classProgramVersion = Nothing
 
             If Me._dicobjKeys.ContainsKey(ushDecID) Then
-                objRet = DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).firstGuiltyVersion
+                objRet = Me._dicobjKeys.Item(ushDecID).firstGuiltyVersion
             End If
 
             Return (objRet)
@@ -817,7 +811,7 @@ Namespace library.crypto
             bolRet = False
 
             If Me._dicobjKeys.ContainsKey(ushDecID) Then
-                DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).firstGuiltyVersion = objFirstGuiltyVersion
+                Me._dicobjKeys.Item(ushDecID).firstGuiltyVersion = objFirstGuiltyVersion
                 bolRet = True
             End If
 
@@ -844,7 +838,7 @@ Namespace library.crypto
             Dim objRet As classProgramVersion = Nothing
 
             If Me._dicobjKeys.ContainsKey(ushDecID) Then
-                objRet = DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).lastGuiltyVersion
+                objRet = Me._dicobjKeys.Item(ushDecID).lastGuiltyVersion
             End If
 
             Return (objRet)
@@ -872,7 +866,7 @@ Namespace library.crypto
             bolRet = False
 
             If Me._dicobjKeys.ContainsKey(ushDecID) Then
-                DirectCast(Me._dicobjKeys.Item(ushDecID), classKeyPlus).lastGuiltyVersion = objLastGuiltyVersion
+                Me._dicobjKeys.Item(ushDecID).lastGuiltyVersion = objLastGuiltyVersion
                 bolRet = True
             End If
 

@@ -11,10 +11,10 @@ Namespace library.crypto
             Me._bSaveMode = False
         End Sub
 
-        Public Sub New(ByVal sKey As String, ByVal objEncoding As Text.Encoding, ByVal bSaveModeMode As Boolean)
+        Public Sub New(ByVal sKey As String, ByVal objEncoding As Text.Encoding, ByVal bSaveMode As Boolean)
             Me.setKey(sKey)
             Me._objEncoding = objEncoding
-            Me._bSaveMode = bSaveModeMode
+            Me._bSaveMode = bSaveMode
         End Sub
 
         Public Sub setKey(ByVal sKey As String)
