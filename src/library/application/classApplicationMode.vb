@@ -7,7 +7,6 @@ Public Class classApplicationMode
     ''' </summary>
     Public Shared Function getShortDescription(objValue As enumApplicationModes, Optional bUseGermanLanguage As Boolean = False) As String
         'default values
-        Dim objException As New ArgumentException
         Dim sResult As String = Nothing
 
         ' Only appmNormal, appmTestMode and appmRealMode are handled here; a new enum member needs

@@ -6,7 +6,6 @@ Public Class classDebugMode
     ''' </summary>
     Public Shared Function getShortDescription(objValue As enumDebugModes, Optional bUseGermanLanguage As Boolean = False) As String
         'default values
-        Dim objException As New ArgumentException
         ' Stays Nothing when objValue matches none of the five cases, and that Nothing is what
         ' gets returned.
         Dim sResult As String = Nothing

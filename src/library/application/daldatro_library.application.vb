@@ -584,7 +584,7 @@ Public MustInherit Class classParametersOfApplicationBase
     ''' </summary>
     ''' <param name="lbLabel">The label object to set</param>
     ''' <param name="objApplicationMode">The application mode</param>
-    Public Shared Function setApplicationModeLabel(ByRef lbLabel As System.Windows.Forms.Label, Optional objApplicationMode As enumApplicationModes = CType(-1, enumApplicationModes))
+    Public Shared Sub setApplicationModeLabel(ByRef lbLabel As System.Windows.Forms.Label, Optional objApplicationMode As enumApplicationModes = CType(-1, enumApplicationModes))
 
         If objApplicationMode < 0 Then objApplicationMode = getApplicationMode(False)
 
@@ -606,9 +606,9 @@ Public MustInherit Class classParametersOfApplicationBase
 
         End If
 
-    End Function
+    End Sub
 
-    Public Shared Function setApplicationModeLabel(ByRef tsslbLabel As System.Windows.Forms.ToolStripLabel, Optional objApplicationMode As enumApplicationModes = CType(-1, enumApplicationModes))
+    Public Shared Sub setApplicationModeLabel(ByRef tsslbLabel As System.Windows.Forms.ToolStripLabel, Optional objApplicationMode As enumApplicationModes = CType(-1, enumApplicationModes))
 
         If objApplicationMode < 0 Then objApplicationMode = getApplicationMode(False)
 
@@ -630,7 +630,7 @@ Public MustInherit Class classParametersOfApplicationBase
 
         End If
 
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Function which tries to find out which debug mode was used to call the application
