@@ -9,7 +9,7 @@ Namespace library.compression
 ''' Class for compressing Files.
 ''' </summary>
 ''' <remarks>
-'''  * The FileCompression class can compress any type of file using gzip.
+'''  * classGZIPcompression can compress any type of file using gzip.
 ''' </remarks>
 Public Class classGZIPcompression
 
@@ -17,7 +17,7 @@ Public Class classGZIPcompression
     ''' <param name="sPath">The path to the file to compress</param>
     ''' <param name="sFilename">The filename to compress</param>
     ''' <remarks>
-    ''' The CompressFile() function will compress any file using the gzip compression
+    ''' compressFile() will compress any file using the gzip compression
     ''' scheme.
     ''' </remarks>
     Public Shared Sub compressFile(ByVal sPath As String, ByVal sFilename As String)
@@ -29,7 +29,7 @@ Public Class classGZIPcompression
     ''' <summary>Compress a file using the gzip compression scheme</summary>
     ''' <param name="sFileposition">The path and filepath to compress</param>
     ''' <remarks>
-    ''' The CompressFile() function will compress any file using the gzip compression
+    ''' compressFile() will compress any file using the gzip compression
     ''' scheme.
     ''' </remarks>
     Public Shared Sub compressFile(ByVal sFileposition As String)
@@ -68,7 +68,7 @@ Public Class classGZIPcompression
     ''' <param name="sPath">The path of the file to decompress (must have a ".gz" extension</param>
     ''' <param name="sFilename">The filename of the file to decompress (must have a ".gz" extension</param>
     ''' <remarks>
-    ''' The DecompressFile() function will decompress any file that was compressed using
+    ''' decompressFile() will decompress any file that was compressed using
     ''' the gzip compression scheme.
     ''' </remarks>
     Public Shared Sub decompressFile(ByVal sPath As String, ByVal sFilename As String)
@@ -80,7 +80,7 @@ Public Class classGZIPcompression
     ''' <summary>Decompress a file that was compressed using the gzip compression scheme</summary>
     ''' <param name="sFileposition">The path and filename of the file to decompress (must have a ".gz" extension)</param>
     ''' <remarks>
-    ''' The DecompressFile() function will decompress any file that was compressed using
+    ''' decompressFile() will decompress any file that was compressed using
     ''' the gzip compression scheme.
     ''' </remarks>
     Public Shared Sub decompressFile(ByVal sFileposition As String)

@@ -79,8 +79,8 @@ Public Class Ping
     Public Function send() As Boolean
 
         Dim bReturnValue As Boolean = False
-        Dim byLoopCount As Integer
-        Dim ping_obj As New System.Net.NetworkInformation.Ping()
+        Dim iLoopCount As Integer
+        Dim objPing As New System.Net.NetworkInformation.Ping()
         Dim pingOptions As New System.Net.NetworkInformation.PingOptions()
         Dim reply As PingReply
         ' The upper bound is 32, so the payload is 33 bytes.
@@ -94,9 +94,9 @@ Public Class Ping
         iRequestTimeSum = 0
 
         ' Job starten
-        For byLoopCount = 1 To byCountPings
+        For iLoopCount = 1 To byCountPings
             Try
-                reply = ping_obj.Send(sHost, iTimeout, buffer, pingOptions)
+                reply = objPing.Send(sHost, iTimeout, buffer, pingOptions)
                 ' Only Success updates the times. Statuses other than Success and TimedOut are
                 ' counted in neither counter.
                 If reply.Status = IPStatus.Success Then
@@ -128,7 +128,7 @@ Public Class Ping
         Next
 
 
-        ping_obj.Dispose()
+        objPing.Dispose()
 
         ' Ergebnis zurückgeben
         Return bReturnValue
@@ -237,13 +237,13 @@ Public Class Ping
         Get
 
             ' Variblendeklaration
-            Dim iReturnValue As Double = 0.0
+            Dim dblReturnValue As Double = 0.0
 
             ' Erfolgsrate berechnen
-            If byCountPingsSuccessfully > 0 AndAlso CountPingsOverall > 0 Then iReturnValue = byCountPingsSuccessfully / CountPingsOverall
+            If byCountPingsSuccessfully > 0 AndAlso CountPingsOverall > 0 Then dblReturnValue = byCountPingsSuccessfully / CountPingsOverall
 
             ' Ergebnis zurückgeben
-            Return iReturnValue
+            Return dblReturnValue
 
         End Get
     End Property

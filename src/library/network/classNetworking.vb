@@ -83,7 +83,7 @@ Public Class classNetworking
     Public Shared Function getAllIPaddressesByHostname(sHostname As String) As IPAddress()
 
         Dim objReturnIPAddress() As System.Net.IPAddress = Nothing
-        Dim objEntry As System.Array
+        Dim objEntry As System.Net.IPAddress()
 
 
         ' 1. Schritt:    Host auflösen und alle IP adressen abrufen
@@ -101,7 +101,7 @@ Public Class classNetworking
         If Not IsNothing(objEntry) Then
 
             ' Rückgabewert setzen
-            objReturnIPAddress = DirectCast(objEntry, System.Net.IPAddress())
+            objReturnIPAddress = objEntry
 
         End If
 

@@ -131,7 +131,7 @@ Namespace library.networkClient
 
                 For iIndex = 0 To arrsUsableIPs.Length - 1
 
-                    sData = arrsUsableIPs(iIndex).Replace(" ", "").ToUpper.Split(CType(":", Char))
+                    sData = arrsUsableIPs(iIndex).Replace(" ", "").ToUpper.Split(":"c)
 
                     If sData.Length <> 2 Then
                         iErrorcode = 901
