@@ -799,13 +799,13 @@ Public Class classConfFileINI
 		Public MustOverride Function buildRealLine() As String
 
 		''' <summary>Ist eine Caption</summary>
-		Public MustOverride Function isCaption() As String
+		Public MustOverride Function isCaption() As Boolean
 
 		''' <summary>Ist eine Definition/Key-Value-Pair</summary>
-		Public MustOverride Function isKeyValuePair() As String
+		Public MustOverride Function isKeyValuePair() As Boolean
 
 		''' <summary>Ist ein Kommentar</summary>
-		Public MustOverride Function isComment() As String
+		Public MustOverride Function isComment() As Boolean
 
 		Protected Sub New()
 		End Sub
@@ -934,19 +934,15 @@ Public Class classConfFileINI
 			Return sRealLine
 		End Function
 
-		''' <summary>
-		''' Declared As String. True is converted to "True" here and back to Boolean where the
-		''' result is tested with If.
-		''' </summary>
-		Public Overrides Function isCaption() As String
+		Public Overrides Function isCaption() As Boolean
 			Return True
 		End Function
 
-		Public Overrides Function isKeyValuePair() As String
+		Public Overrides Function isKeyValuePair() As Boolean
 			Return False
 		End Function
 
-		Public Overrides Function isComment() As String
+		Public Overrides Function isComment() As Boolean
 			Return False
 		End Function
 
@@ -991,15 +987,15 @@ Public Class classConfFileINI
 			Return sRealLine
 		End Function
 
-		Public Overrides Function isCaption() As String
+		Public Overrides Function isCaption() As Boolean
 			Return False
 		End Function
 
-		Public Overrides Function isKeyValuePair() As String
+		Public Overrides Function isKeyValuePair() As Boolean
 			Return True
 		End Function
 
-		Public Overrides Function isComment() As String
+		Public Overrides Function isComment() As Boolean
 			Return False
 		End Function
 
@@ -1028,15 +1024,15 @@ Public Class classConfFileINI
 			Return "#" + Me._sComment
 		End Function
 
-		Public Overrides Function isCaption() As String
+		Public Overrides Function isCaption() As Boolean
 			Return False
 		End Function
 
-		Public Overrides Function isKeyValuePair() As String
+		Public Overrides Function isKeyValuePair() As Boolean
 			Return False
 		End Function
 
-		Public Overrides Function isComment() As String
+		Public Overrides Function isComment() As Boolean
 			Return True
 		End Function
 
