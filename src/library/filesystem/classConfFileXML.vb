@@ -498,12 +498,12 @@ Public Class classConfFileXML
 
             If (Not (sNextKey Is Nothing)) AndAlso (Not (sRestOfPath Is Nothing)) Then
                 ' Schaue ob die NextKey bereits in diesem Container existiert
-                Dim dblNextKeyID As Double = getOptionGroupID(sNextKey)
+                Dim iNextKeyID As Integer = getOptionGroupID(sNextKey)
 
                 ' Ein Key kann nicht unter einem Path requested werden
-                If dblNextKeyID < 0 Then dblNextKeyID = Me.addOptionGroup(sNextKey)
+                If iNextKeyID < 0 Then iNextKeyID = Me.addOptionGroup(sNextKey)
 
-                If dblNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(CInt(dblNextKeyID)).setOptionAsDouble(sRestOfPath, dblValue)
+                If iNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(iNextKeyID).setOptionAsDouble(sRestOfPath, dblValue)
             End If
 
             Return bReturn
@@ -521,12 +521,12 @@ Public Class classConfFileXML
 
             If (Not (sNextKey Is Nothing)) AndAlso (Not (sRestOfPath Is Nothing)) Then
                 ' Schaue ob die NextKey bereits in diesem Container existiert
-                Dim lNextKeyID As Long = getOptionGroupID(sNextKey)
+                Dim iNextKeyID As Integer = getOptionGroupID(sNextKey)
 
                 ' Ein Key kann nicht unter einem Path requested werden
-                If lNextKeyID < 0 Then lNextKeyID = Me.addOptionGroup(sNextKey)
+                If iNextKeyID < 0 Then iNextKeyID = Me.addOptionGroup(sNextKey)
 
-                If lNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(CInt(lNextKeyID)).setOptionAsLong(sRestOfPath, lValue)
+                If iNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(iNextKeyID).setOptionAsLong(sRestOfPath, lValue)
             End If
 
             Return bReturn
@@ -668,8 +668,8 @@ Public Class classConfFileXML
             classBaseOptionContainer.extractFirstPartOfPath(sPath, sNextKey, sRestOfPath)
 
             If (Not (sNextKey Is Nothing)) AndAlso (Not (sRestOfPath Is Nothing)) Then
-                Dim dblNextKeyID As Double = getOptionGroupID(sNextKey)
-                If dblNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(CInt(dblNextKeyID)).getOptionAsDouble(sRestOfPath, dblValue)
+                Dim iNextKeyID As Integer = getOptionGroupID(sNextKey)
+                If iNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(iNextKeyID).getOptionAsDouble(sRestOfPath, dblValue)
             End If
 
             Return bReturn
@@ -699,8 +699,8 @@ Public Class classConfFileXML
             classBaseOptionContainer.extractFirstPartOfPath(sPath, sNextKey, sRestOfPath)
 
             If (Not (sNextKey Is Nothing)) AndAlso (Not (sRestOfPath Is Nothing)) Then
-                Dim lNextKeyID As Long = getOptionGroupID(sNextKey)
-                If lNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(CInt(lNextKeyID)).getOptionAsLong(sRestOfPath, lValue)
+                Dim iNextKeyID As Integer = getOptionGroupID(sNextKey)
+                If iNextKeyID >= 0 Then bReturn = Me._arrobjOptionGroups(iNextKeyID).getOptionAsLong(sRestOfPath, lValue)
             End If
 
             Return bReturn
@@ -808,15 +808,15 @@ Public Class classConfFileXML
 
         Private Function addOption(ByVal sKey As String) As Integer
 
-            Dim id As Integer
+            Dim iID As Integer
             Dim iLen As Integer
 
             ' Bereits vorhanden ? Wenn ja, negative Rückgabe mit negativer ID
-            id = Me.getOptionID(sKey)
-            If id >= 0 Then
+            iID = Me.getOptionID(sKey)
+            If iID >= 0 Then
                 ' As in addOptionGroup, a found option comes back negated, and index 0 gives 0
                 ' either way.
-                addOption = (-1 * id)
+                addOption = (-1 * iID)
             Else
 
                 ' Ein Key kann nicht unter einem Path requested werden
@@ -942,10 +942,10 @@ Public Class classConfFileXML
                 Else
                     ' Ein Key kann nicht unter einem Path requested werden
                     ' Schaue ob die NextKey bereits in diesem Container existiert
-                    Dim dblNextKeyID As Double = Me.getOptionID(sNextKey)
-                    If dblNextKeyID < 0 Then dblNextKeyID = Me.addOption(sNextKey)
-                    If dblNextKeyID >= 0 Then
-                        Me._arrobjOptions(CInt(dblNextKeyID)).dblValue = dblValue
+                    Dim iNextKeyID As Integer = Me.getOptionID(sNextKey)
+                    If iNextKeyID < 0 Then iNextKeyID = Me.addOption(sNextKey)
+                    If iNextKeyID >= 0 Then
+                        Me._arrobjOptions(iNextKeyID).dblValue = dblValue
                         bReturn = True
                     End If
                 End If
@@ -970,10 +970,10 @@ Public Class classConfFileXML
                 Else
                     ' Ein Key kann nicht unter einem Path requested werden
                     ' Schaue ob die NextKey bereits in diesem Container existiert
-                    Dim lNextKeyID As Long = Me.getOptionID(sNextKey)
-                    If lNextKeyID < 0 Then lNextKeyID = Me.addOption(sNextKey)
-                    If lNextKeyID >= 0 Then
-                        Me._arrobjOptions(CInt(lNextKeyID)).lValue = lValue
+                    Dim iNextKeyID As Integer = Me.getOptionID(sNextKey)
+                    If iNextKeyID < 0 Then iNextKeyID = Me.addOption(sNextKey)
+                    If iNextKeyID >= 0 Then
+                        Me._arrobjOptions(iNextKeyID).lValue = lValue
                         bReturn = True
                     End If
                 End If
@@ -1118,9 +1118,9 @@ Public Class classConfFileXML
                 If Not (sRestOfPath Is Nothing) Then
                     bReturn = MyBase.getOptionAsDouble(sPath, dblValue)
                 Else
-                    Dim dblNextKeyID As Double = Me.getOptionID(sNextKey)
-                    If dblNextKeyID >= 0 Then
-                        dblValue = Me._arrobjOptions(CInt(dblNextKeyID)).dblValue
+                    Dim iNextKeyID As Integer = Me.getOptionID(sNextKey)
+                    If iNextKeyID >= 0 Then
+                        dblValue = Me._arrobjOptions(iNextKeyID).dblValue
                         bReturn = True
                     End If
                 End If
@@ -1146,9 +1146,9 @@ Public Class classConfFileXML
                 If Not (sRestOfPath Is Nothing) Then
                     bReturn = MyBase.getOptionAsLong(sPath, lValue)
                 Else
-                    Dim lNextKeyID As Long = Me.getOptionID(sNextKey)
-                    If lNextKeyID >= 0 Then
-                        lValue = Me._arrobjOptions(CInt(lNextKeyID)).lValue
+                    Dim iNextKeyID As Integer = Me.getOptionID(sNextKey)
+                    If iNextKeyID >= 0 Then
+                        lValue = Me._arrobjOptions(iNextKeyID).lValue
                         bReturn = True
                     End If
                 End If
