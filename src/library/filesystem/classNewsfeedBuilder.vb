@@ -42,10 +42,10 @@ Public Class classNewsfeedBuilder
 
    Public Property link As Uri
       Get
-         Dim sReturn As Uri = Nothing
+         Dim uriReturn As Uri = Nothing
          
-         If Not _uriLink Is Nothing Then sReturn = _uriLink
-         Return sReturn
+         If Not _uriLink Is Nothing Then uriReturn = _uriLink
+         Return uriReturn
       End Get
       Set(ByVal uriValue As Uri)
          _uriLink = uriValue
@@ -262,7 +262,6 @@ Public Class classNewsfeedBuilder
    ''' </summary>
    Private Function checkRSSfeedDocumentContent(ByVal sglVersion As Single) As Dictionary(Of Short, String)
       Dim dicReturn As Dictionary(Of Short, String) = New Dictionary(Of Short, String)
-      Dim dtNow As Date = Now
       
       If sglVersion <> 2 Then
          dicReturn.Add(9001, "Es werden nicht alle Versionen für RSS-Feeds unterstützt")
@@ -463,8 +462,7 @@ Public Class classNewsfeedBuilder
    ''' </summary>
    Private Function checkATOMfeedDocumentContent(ByVal sglVersion As Single) As Dictionary(Of Short, String)
       Dim dicReturn As Dictionary(Of Short, String) = New Dictionary(Of Short, String)
-      Dim dtNow As Date = Now
-      Dim iNum_1, iNum_2, iNum_3, iID, iIDnext, iIDover As Short
+      Dim iLastPairIndex, iIndex, iLaterIndex, iID, iIDnext, iIDover As Short
       Dim lstiIDSort As List(Of Short)
 
       If sglVersion <> 1 Then
@@ -499,15 +497,15 @@ Public Class classNewsfeedBuilder
             ' items it is given. The order is taken once before any change and is not sorted
             ' again.
             lstiIDSort = getTimeSortedItemIDs
-            iNum_1 = lstiIDSort.Count - 2
-            For iNum_2 = 0 To iNum_1
-               iID = lstiIDSort(iNum_2)
-               iIDnext = lstiIDSort(iNum_2 + 1)
+            iLastPairIndex = lstiIDSort.Count - 2
+            For iIndex = 0 To iLastPairIndex
+               iID = lstiIDSort(iIndex)
+               iIDnext = lstiIDSort(iIndex + 1)
                If _lstobjItems(iID).updated = _lstobjItems(iIDnext).updated AndAlso _lstobjItems(iID).updated <> Nothing Then
                   _lstobjItems(iIDnext).updated = _lstobjItems(iID).updated.AddSeconds(1)
-                  If iNum_2 + 2 <= iNum_1 + 1 Then
-                     For iNum_3 = iNum_2 + 2 To iNum_1 + 1
-                        iIDover = lstiIDSort(iNum_3)
+                  If iIndex + 2 <= iLastPairIndex + 1 Then
+                     For iLaterIndex = iIndex + 2 To iLastPairIndex + 1
+                        iIDover = lstiIDSort(iLaterIndex)
                         If _lstobjItems(iIDover).updated < _lstobjItems(iIDnext).updated Then
                            _lstobjItems(iIDover).updated = _lstobjItems(iIDnext).updated
                         End If
@@ -525,7 +523,7 @@ Public Class classNewsfeedBuilder
       Dim dtNow As Date = Now
       Dim xmlNamespace As XmlNamespaceManager
       Dim xmlRoot As XmlElement
-      Dim xmlCurrent, xmlSub_1, xmlSub_2 As XmlElement
+      Dim xmlCurrent, xmlAuthorName, xmlAuthorEmail As XmlElement
       Dim dicshsErrors As Dictionary(Of Short, String)
       Dim sLocalLanguage As String
       Dim dtLocalUpdate As Date
@@ -604,19 +602,19 @@ Public Class classNewsfeedBuilder
                xmlCurrent.InnerText = classAssemblyAttributeInfo.getTitle(Nothing)
                xmlRoot.AppendChild(xmlCurrent)
 
-               xmlSub_1 = .CreateElement("name", conNamespaceAtom)
-               xmlSub_2 = .CreateElement("email", conNamespaceAtom)
+               xmlAuthorName = .CreateElement("name", conNamespaceAtom)
+               xmlAuthorEmail = .CreateElement("email", conNamespaceAtom)
                If _sManagingEditorMailAddress Is Nothing Then
-                  xmlSub_1.InnerText = "(undefiniert)"
-                  xmlSub_2.InnerText = "(undefiniert)"
+                  xmlAuthorName.InnerText = "(undefiniert)"
+                  xmlAuthorEmail.InnerText = "(undefiniert)"
                Else
-                  xmlSub_1.InnerText = _sManagingEditorLabel
-                  xmlSub_2.InnerText = _sManagingEditorMailAddress
+                  xmlAuthorName.InnerText = _sManagingEditorLabel
+                  xmlAuthorEmail.InnerText = _sManagingEditorMailAddress
                End If
                ' The author is taken from the managing editor. Atom gets no webmaster element.
                xmlCurrent = .CreateElement("author", conNamespaceAtom)
-               xmlCurrent.AppendChild(xmlSub_1)
-               xmlCurrent.AppendChild(xmlSub_2)
+               xmlCurrent.AppendChild(xmlAuthorName)
+               xmlCurrent.AppendChild(xmlAuthorEmail)
                xmlRoot.AppendChild(xmlCurrent)
 
                If Not _lstobjItems Is Nothing Then
@@ -659,7 +657,6 @@ Public Class classNewsfeedBuilder
 
    Private Function getTimeSortedItemIDs() As List(Of Short)
       Dim lstReturn As List(Of Short) = New List(Of Short)
-      Dim dtNow As Date = Now
 
       Dim iID As Short = 0
       Dim objIDsSorted As SortedDictionary(Of String, Short) = New SortedDictionary(Of String,Short)
@@ -709,8 +706,8 @@ Public Class classNewsfeedBuilder
          _dicisCategories = New Dictionary(Of Integer, String)
       End Sub
 
-      Public Sub New(ByVal sTitle As String, ByVal dtUpdated As Date, ByVal sLink As Uri, Optional ByVal bPermanentLink As Boolean = False)
-         Me.New(sTitle, Nothing, dtUpdated, sLink, bPermanentLink)
+      Public Sub New(ByVal sTitle As String, ByVal dtUpdated As Date, ByVal uriLink As Uri, Optional ByVal bPermanentLink As Boolean = False)
+         Me.New(sTitle, Nothing, dtUpdated, uriLink, bPermanentLink)
       End Sub
 
       Public Sub New(ByVal sTitle As String, ByVal sSummary As String, ByVal dtUpdated As Date)
@@ -725,8 +722,8 @@ Public Class classNewsfeedBuilder
          Me.New(sTitle, sSummary, Nothing, uriLink, bPermanentLink)
       End Sub
 
-      Public Sub New(ByVal sTitle As String, ByVal sLink As Uri, Optional ByVal bPermanentLink As Boolean = False)
-         Me.New(sTitle, Nothing, Nothing, sLink, bPermanentLink)
+      Public Sub New(ByVal sTitle As String, ByVal uriLink As Uri, Optional ByVal bPermanentLink As Boolean = False)
+         Me.New(sTitle, Nothing, Nothing, uriLink, bPermanentLink)
       End Sub
 
       Public Sub New(ByVal sTitle As String, ByVal sSummary As String)
@@ -757,10 +754,10 @@ Public Class classNewsfeedBuilder
 
       Public ReadOnly Property link As Uri
          Get
-            Dim sReturn As Uri = Nothing
+            Dim uriReturn As Uri = Nothing
             
-            If Not _uriLink Is Nothing Then sReturn = _uriLink
-            Return sReturn
+            If Not _uriLink Is Nothing Then uriReturn = _uriLink
+            Return uriReturn
          End Get
       End Property
 
