@@ -249,7 +249,7 @@ Namespace library.filesystem
         '@Description("Resets log file by deleted and create it new.") _
         '@FunctionType("public") _
         '@IsOverloaded("0") _
-        Public Function reset() As Object
+        Public Function reset() As Byte
 
             ' set file object attributes
             generateFilepositionAutomatically()
@@ -259,9 +259,8 @@ Namespace library.filesystem
             Dim sFileContent As String
 
             ' get file content
-            sFileContent = "{logfile " & CStr(Format(constFileVersion, "0.0")).Replace(",", ".") & " <" & getCopyright(Nothing) & ">}" & vbNewLine
-            ' The Byte from writeFileContent is returned boxed as Object: 0 when written, 254 on
-            ' failure.
+            sFileContent = "{logfile " & Format(constFileVersion, "0.0").Replace(",", ".") & " <" & getCopyright(Nothing) & ">}" & vbNewLine
+            ' 0 when written, 254 on failure.
             reset = _objTextfile.writeFileContent(sFileContent)
         End Function
 
@@ -282,7 +281,7 @@ Namespace library.filesystem
             If Not _objTextfile.ExistsFile Then
 
                 ' recreate log file
-                byReturnValue = CByte(reset())
+                byReturnValue = reset()
             End If
 
             ' The line is appended only when the file already existed or the header write returned

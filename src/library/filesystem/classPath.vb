@@ -40,7 +40,7 @@ Namespace library.filesystem
         '@Description("Normalizes a file system path to the backslash slash style and trim it by ending and start spaces.") _
         '@FunctionType("public") _
         '@IsOverloaded("0") _
-        Public Shared Function normalizePathInWindowsStyle(sPath As String, Optional ByVal bWithTerminationbBackslash As Boolean = True) As String
+        Public Shared Function normalizePathInWindowsStyle(sPath As String, Optional ByVal bWithTerminationBackslash As Boolean = True) As String
 
             ' initializes the return value
             normalizePathInWindowsStyle = sPath
@@ -56,19 +56,19 @@ Namespace library.filesystem
             ' replace all file system terminations backslashes
             Dim regTerminationSlash As System.Text.RegularExpressions.Regex
             ' Exactly one trailing backslash is removed and then added back when
-            ' bWithTerminationbBackslash is True. "C:/data/" and "C:/data" both give "C:\data\",
+            ' bWithTerminationBackslash is True. "C:/data/" and "C:/data" both give "C:\data\",
             ' or "C:\data" when the flag is False.
             regTerminationSlash = New System.Text.RegularExpressions.Regex("\\$")
             normalizePathInWindowsStyle = regTerminationSlash.Replace(normalizePathInWindowsStyle, "")
 
             ' enable slash by ending
-            If bWithTerminationbBackslash Then : normalizePathInWindowsStyle = normalizePathInWindowsStyle & "\" : End If
+            If bWithTerminationBackslash Then : normalizePathInWindowsStyle = normalizePathInWindowsStyle & "\" : End If
         End Function
 
         '@Description("Normalizes a file system path to the slash style and trim it by ending and start spaces.") _
         '@FunctionType("public") _
         '@IsOverloaded("0") _
-        Public Shared Function normalizePathInLinuxStyle(sPath As String, Optional ByVal bWithTerminationbSlash As Boolean = True) As String
+        Public Shared Function normalizePathInLinuxStyle(sPath As String, Optional ByVal bWithTerminationSlash As Boolean = True) As String
 
             ' initializes the return value
             normalizePathInLinuxStyle = sPath
@@ -83,7 +83,7 @@ Namespace library.filesystem
             normalizePathInLinuxStyle = System.Text.RegularExpressions.Regex.Replace(normalizePathInLinuxStyle, "/$", "")
 
             ' enable slash by ending
-            If bWithTerminationbSlash Then : normalizePathInLinuxStyle = normalizePathInLinuxStyle & "/" : End If
+            If bWithTerminationSlash Then : normalizePathInLinuxStyle = normalizePathInLinuxStyle & "/" : End If
         End Function
 
         '@Description("Ensures the file system path.") _

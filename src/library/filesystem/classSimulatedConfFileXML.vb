@@ -3,8 +3,8 @@ Option Compare Text
 Imports System.Text.RegularExpressions
 
 Imports daldatro.library.application
-Imports daldatro.library.fileSystem.classFile
-Imports daldatro.library.fileSystem.classConfFileINI.classAddressOfINIvalue
+Imports daldatro.library.filesystem.classFile
+Imports daldatro.library.filesystem.classConfFileINI.classAddressOfINIvalue
 
 Namespace library.filesystem
 

@@ -144,7 +144,7 @@ Namespace library.filesystem
 
                     ' get the next line
                     arrsFileContent(i) = sLine
-                    i = i + 1S
+                    i = i + 1
                 Next
             End If
         End Function
