@@ -67,14 +67,14 @@ Namespace library.printing
             'Anmeldung: Textblock
 
             Dim i As Integer
-            Dim itypTextblock As New structTextBlock
+            Dim objTextblock As New structTextBlock
 
-            itypTextblock.sText = sText
-            itypTextblock.objFont = objFont
-            itypTextblock.iMarginTop = iMarginTop
-            itypTextblock.iMarginBottom = iMarginBottom
-            itypTextblock.iMarginLeft = iMarginLeft
-            itypTextblock.iMarginRight = iMarginRight
+            objTextblock.sText = sText
+            objTextblock.objFont = objFont
+            objTextblock.iMarginTop = iMarginTop
+            objTextblock.iMarginBottom = iMarginBottom
+            objTextblock.iMarginLeft = iMarginLeft
+            objTextblock.iMarginRight = iMarginRight
 
             'Array erweitern
             i = -1
@@ -102,7 +102,7 @@ Namespace library.printing
 
             If i >= 0 Then
 
-                arrobjTextBlocks(i) = itypTextblock
+                arrobjTextBlocks(i) = objTextblock
 
             End If
 
@@ -116,8 +116,8 @@ Namespace library.printing
             Get
                 Return ushSpaceBetweenBorderAndText
             End Get
-            Set(ByVal uintSpaceBetweenBorderAndTextubpar As UInt16)
-                ushSpaceBetweenBorderAndText = uintSpaceBetweenBorderAndTextubpar
+            Set(ByVal ushValue As UInt16)
+                ushSpaceBetweenBorderAndText = ushValue
             End Set
         End Property
 
@@ -125,8 +125,8 @@ Namespace library.printing
             Get
                 Return ushSpaceBetweenLineAndText
             End Get
-            Set(ByVal uintSpaceBetweenLineAndTextubpar As UInt16)
-                ushSpaceBetweenLineAndText = uintSpaceBetweenLineAndTextubpar
+            Set(ByVal ushValue As UInt16)
+                ushSpaceBetweenLineAndText = ushValue
             End Set
         End Property
 
@@ -134,8 +134,8 @@ Namespace library.printing
             Get
                 Return ushThreshold
             End Get
-            Set(ByVal uintThresholdubpar As UInt16)
-                ushThreshold = uintThresholdubpar
+            Set(ByVal ushValue As UInt16)
+                ushThreshold = ushValue
             End Set
         End Property
 
@@ -164,7 +164,7 @@ Namespace library.printing
 
         Public Function printTextBlock(ByRef objE As PrintPageEventArgs) As Boolean
 
-            Dim bent As Boolean = False
+            Dim bPageEnd As Boolean = False
 
             Dim bMoreTextblocks As Boolean
 
@@ -184,7 +184,7 @@ Namespace library.printing
             Dim objTextToPrintCurrently As System.Text.StringBuilder
             Dim bLoopBreak As Boolean
             Dim sTextCurrentlyPrinting As String
-            Dim iStringpreCheck As String
+            Dim sStringPreCheck As String
 
             'nächste nichtleeren Textblock suchen
 
@@ -274,9 +274,9 @@ Namespace library.printing
 
                     If Me.objTextToPrint.Length >= 1 Then
 
-                        iStringpreCheck = Me.objTextToPrint.Chars(0)
+                        sStringPreCheck = Me.objTextToPrint.Chars(0)
 
-                        If iStringpreCheck = vbLf Then
+                        If sStringPreCheck = vbLf Then
 
                             bLoopBreak = True
                             Me.objTextToPrint = Me.objTextToPrint.Remove(0, 1)
@@ -288,9 +288,9 @@ Namespace library.printing
 
                     If Me.objTextToPrint.Length > 1 Then
 
-                        iStringpreCheck = Me.objTextToPrint.Chars(0) & Me.objTextToPrint.Chars(1)
+                        sStringPreCheck = Me.objTextToPrint.Chars(0) & Me.objTextToPrint.Chars(1)
 
-                        If iStringpreCheck = vbCrLf Then
+                        If sStringPreCheck = vbCrLf Then
 
                             bLoopBreak = True
                             Me.objTextToPrint = Me.objTextToPrint.Remove(0, 2)
@@ -309,9 +309,9 @@ Namespace library.printing
                             ' Width is measured only after a space, slash or backslash, so lines
                             ' break only there. The line that crosses the limit is still printed
                             ' whole, and a word is never split.
-                            iStringpreCheck = " /\"
+                            sStringPreCheck = " /\"
 
-                            If iStringpreCheck.IndexOf(objTextToPrintCurrently.Chars(objTextToPrintCurrently.Length - 1)) >= 0 Then
+                            If sStringPreCheck.IndexOf(objTextToPrintCurrently.Chars(objTextToPrintCurrently.Length - 1)) >= 0 Then
 
                                 sTextCurrentlyPrinting = objTextToPrintCurrently.ToString
 
@@ -381,17 +381,17 @@ Namespace library.printing
 
                 Else
 
-                    bent = True
+                    bPageEnd = True
 
                 End If
 
             Else
 
-                bent = True
+                bPageEnd = True
 
             End If
 
-            Return bent
+            Return bPageEnd
 
         End Function
 
@@ -428,8 +428,6 @@ Namespace library.printing
             ' the numbering.
             sText = "Seite " & iPageNumber
             objE.Graphics.DrawString(sText, Me.objBaseFont, Brushes.Black, CSng(objE.MarginBounds.Right - objE.Graphics.MeasureString(sText, Me.objBaseFont).Width + 3), CSng(objE.MarginBounds.Bottom + ushSpaceBetweenLineAndText))
-
-            Exit Sub
 
         End Sub
 
