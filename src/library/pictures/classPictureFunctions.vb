@@ -122,7 +122,7 @@ Namespace library.pictures
 
             Dim sIcon As String = Nothing
             Dim objMemoryStream As New MemoryStream()
-            Dim bytFrombBMP As Byte()
+            Dim arrbyPicture As Byte()
 
             Try
                 objIcon.Save(objMemoryStream)
@@ -134,16 +134,16 @@ Namespace library.pictures
 
             End Try
 
-            bytFrombBMP = Nothing
+            arrbyPicture = Nothing
 
             If objMemoryStream IsNot Nothing Then
-                bytFrombBMP = objMemoryStream.ToArray()
+                arrbyPicture = objMemoryStream.ToArray()
             End If
 
             If objMemoryStream IsNot Nothing Then
 
                 Try
-                    sIcon = Convert.ToBase64String(bytFrombBMP)
+                    sIcon = Convert.ToBase64String(arrbyPicture)
 
                 Catch ex As System.Exception
                     ' Bild nicht konvertierbar
@@ -162,20 +162,20 @@ Namespace library.pictures
 
             Dim sBitmap As String = Nothing
             Dim objMemoryStream As New MemoryStream()
-            Dim enumImageFormat As ImageFormat
-            Dim bytFrombBMP As Byte()
+            Dim objImageFormat As ImageFormat
+            Dim arrbyPicture As Byte()
 
             Try
-                enumImageFormat = getImageFormat(objBitmap)
+                objImageFormat = getImageFormat(objBitmap)
 
                 ' These formats have no encoder, so such a bitmap is stored as PNG
-                If (enumImageFormat.Equals(ImageFormat.Exif) Or _
-                        enumImageFormat.Equals(ImageFormat.MemoryBmp) Or _
-                        enumImageFormat.Equals(ImageFormat.Icon)) Then
-                    enumImageFormat = ImageFormat.Png
+                If (objImageFormat.Equals(ImageFormat.Exif) Or _
+                        objImageFormat.Equals(ImageFormat.MemoryBmp) Or _
+                        objImageFormat.Equals(ImageFormat.Icon)) Then
+                    objImageFormat = ImageFormat.Png
                 End If
 
-                objBitmap.Save(objMemoryStream, enumImageFormat)
+                objBitmap.Save(objMemoryStream, objImageFormat)
 
                 objMemoryStream.Flush()
                 objMemoryStream.Seek(0, SeekOrigin.Begin)
@@ -185,16 +185,16 @@ Namespace library.pictures
 
             End Try
 
-            bytFrombBMP = Nothing
+            arrbyPicture = Nothing
 
             If objMemoryStream IsNot Nothing Then
-                bytFrombBMP = objMemoryStream.ToArray()
+                arrbyPicture = objMemoryStream.ToArray()
             End If
 
             If objMemoryStream IsNot Nothing Then
 
                 Try
-                    sBitmap = Convert.ToBase64String(bytFrombBMP)
+                    sBitmap = Convert.ToBase64String(arrbyPicture)
 
                 Catch ex As System.Exception
                     ' Bild nicht konvertierbar
@@ -209,26 +209,26 @@ Namespace library.pictures
         ''' <summary>
         ''' Funktion, die einen String wieder in ein Icon verwandelt.
         ''' </summary>
-        Public Shared Function convertStringToIcon(ByVal sBitmap As String) As Icon
+        Public Shared Function convertStringToIcon(ByVal sIcon As String) As Icon
 
             Dim objIcon As Icon = Nothing
 
-            Dim bytFrombBMP As Byte()
+            Dim arrbyPicture As Byte()
             Dim objMemoryStream As MemoryStream
 
             Try
-                bytFrombBMP = System.Convert.FromBase64String(sBitmap)
+                arrbyPicture = System.Convert.FromBase64String(sIcon)
 
             Catch ex As System.Exception
-                bytFrombBMP = Nothing
+                arrbyPicture = Nothing
 
             End Try
 
             objMemoryStream = Nothing
 
-            If bytFrombBMP IsNot Nothing Then
+            If arrbyPicture IsNot Nothing Then
                 objMemoryStream = New MemoryStream()
-                objMemoryStream.Write(bytFrombBMP, 0, bytFrombBMP.Length)
+                objMemoryStream.Write(arrbyPicture, 0, arrbyPicture.Length)
                 objMemoryStream.Flush()
                 objMemoryStream.Seek(0, SeekOrigin.Begin)
             End If
@@ -240,7 +240,7 @@ Namespace library.pictures
 
                 Catch ex As System.Exception
                     ' Bild nicht konvertierbar
-                    bytFrombBMP = Nothing
+                    arrbyPicture = Nothing
 
                 End Try
 
@@ -256,22 +256,22 @@ Namespace library.pictures
         Public Shared Function convertStringToBitmap(ByVal sBitmap As String) As Bitmap
 
             Dim objBitmap As Bitmap = Nothing
-            Dim bytFrombBMP As Byte()
+            Dim arrbyPicture As Byte()
             Dim objMemoryStream As MemoryStream
 
             Try
-                bytFrombBMP = System.Convert.FromBase64String(sBitmap)
+                arrbyPicture = System.Convert.FromBase64String(sBitmap)
 
             Catch ex As System.Exception
-                bytFrombBMP = Nothing
+                arrbyPicture = Nothing
 
             End Try
 
             objMemoryStream = Nothing
 
-            If bytFrombBMP IsNot Nothing Then
+            If arrbyPicture IsNot Nothing Then
                 objMemoryStream = New MemoryStream()
-                objMemoryStream.Write(bytFrombBMP, 0, bytFrombBMP.Length)
+                objMemoryStream.Write(arrbyPicture, 0, arrbyPicture.Length)
                 objMemoryStream.Flush()
                 objMemoryStream.Seek(0, SeekOrigin.Begin)
             End If
@@ -283,7 +283,7 @@ Namespace library.pictures
 
                 Catch ex As System.Exception
                     ' Bild nicht konvertierbar
-                    bytFrombBMP = Nothing
+                    arrbyPicture = Nothing
 
                 End Try
 
