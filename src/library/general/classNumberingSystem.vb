@@ -14,9 +14,9 @@ Public Class classNumberingSystem
         Dim iMaxFromNSI As Integer
         Dim iMaxCharFromNSI As Integer
         Dim sNumberOnlyChar(0) As String
-        Dim dblReskDez As Double
-        Dim intTemp As Double
-        Dim intCntLoop As Double
+        Dim dblRemainder As Double
+        Dim dblTemp As Double
+        Dim dblIntegerPart As Double
 
 
         '*** init errormessage
@@ -67,12 +67,12 @@ Public Class classNumberingSystem
         End If
 
         '*** to Dezimal
-        intTemp = 0
+        dblTemp = 0
         If convert = "" Then
             For iLoop = 0 To UBound(sNumberOnlyChar)
                 ' The positional sum is kept in a Double. For example, "1F" in base 16 gives 1 ×
                 ' 16 + 15 = 31. Whole numbers stay exact only up to 2^53.
-                intTemp = intTemp + (CInt(sNumberOnlyChar(iLoop)) * (iNumberingSystemIn ^ (UBound(sNumberOnlyChar) - iLoop)))
+                dblTemp = dblTemp + (CInt(sNumberOnlyChar(iLoop)) * (iNumberingSystemIn ^ (UBound(sNumberOnlyChar) - iLoop)))
             Next iLoop
         End If
 
@@ -87,12 +87,12 @@ Public Class classNumberingSystem
                 ' Repeated division yields the digits least significant first. The fraction times
                 ' the base is the remainder, rounded to absorb floating error: 31 / 2 = 15.5 gives
                 ' the digit 1.
-                intTemp = intTemp / iNumberingSystemOut
-                intCntLoop = Fix(intTemp)
-                dblReskDez = (intTemp - intCntLoop) * iNumberingSystemOut
-                sNumberOnlyChar(iLoop) = CStr(System.Math.Round(dblReskDez, 0))
-                intTemp = intCntLoop
-            Loop While intTemp <> 0
+                dblTemp = dblTemp / iNumberingSystemOut
+                dblIntegerPart = Fix(dblTemp)
+                dblRemainder = (dblTemp - dblIntegerPart) * iNumberingSystemOut
+                sNumberOnlyChar(iLoop) = CStr(System.Math.Round(dblRemainder, 0))
+                dblTemp = dblIntegerPart
+            Loop While dblTemp <> 0
 
             For iLoop = 0 To UBound(sNumberOnlyChar)
                 If CInt(sNumberOnlyChar(iLoop)) >= 10 Then

@@ -229,7 +229,7 @@ Public Class classMath
          Optional byNecessaryOutputDigits As Byte = 0) As String
 
         ' Goes through the decimal string, so a negative number gives ERR:03.
-        Return convertNumberingSystem(CStr(iNumberIn), 10, byNumberingSystemOut, byNecessaryOutputDigits)
+        Return convertNumberingSystem(CStr(iNumberIn), enumMathNotationPositionalSystems.mnps10_decimal, byNumberingSystemOut, byNecessaryOutputDigits)
 
     End Function
 
@@ -265,7 +265,7 @@ Public Class classMath
 
 
         ' zuerst konvertierte Zahl abrufen
-        sConvertedNumber = convertNumberingSystem(sNumberIn, byNumberingSystemIn, 10, 0)
+        sConvertedNumber = convertNumberingSystem(sNumberIn, byNumberingSystemIn, enumMathNotationPositionalSystems.mnps10_decimal, 0)
 
 
         ' prüfen, ob die Zeichenfolge eine Fehleridentifikation beinhaltet (ERR:XY)
@@ -313,7 +313,7 @@ Public Class classMath
     Public Shared Function convertDecIDtoHexID(iDecID As Integer) As String
 
         ' Ergebnis zurückgeben
-        Return convertNumberingSystem(CStr(iDecID), 10, 16, 0)
+        Return convertNumberingSystem(CStr(iDecID), enumMathNotationPositionalSystems.mnps10_decimal, enumMathNotationPositionalSystems.mnps16_hexadecimal, 0)
 
     End Function
 
@@ -331,7 +331,7 @@ Public Class classMath
 
 
         ' zuerst konvertierte Zahl abrufen
-        sConvertedNumber = convertNumberingSystem(sHexID, 16, 10, 0)
+        sConvertedNumber = convertNumberingSystem(sHexID, enumMathNotationPositionalSystems.mnps16_hexadecimal, enumMathNotationPositionalSystems.mnps10_decimal, 0)
 
 
         ' Ergebnis prüfen
