@@ -1,8 +1,6 @@
-Imports daldatro.tortefen.config
 Imports daldatro.tortefen.settings
 Imports daldatro.library.printing
 Imports daldatro.library.filesystem
-Imports RegHelper
 Imports System.IO
 Imports MSjogren.Samples.ShellLink.VB
 Imports Microsoft.Win32
@@ -19,11 +17,11 @@ Namespace tortefen.methodes
             ' Printdialog öffnen
             AddHandler docPrint.PrintPage, AddressOf docPrint.doPagePrinting
 
-            Dim pd As New PrintDialog()
-            pd.Document = docPrint
+            Dim objPrintDialog As New PrintDialog()
+            objPrintDialog.Document = docPrint
 
-            If pd.ShowDialog() = DialogResult.OK Then
-                pd.Document.Print()
+            If objPrintDialog.ShowDialog() = DialogResult.OK Then
+                objPrintDialog.Document.Print()
             End If
         End Sub
 
@@ -137,13 +135,13 @@ Namespace tortefen.methodes
         Public Shared Function terminateOpenInstances() As Boolean
             Dim bnOK As Boolean = True
 
-            Dim iaiProcesses() As Process = getOpenInstances()
+            Dim arrobjProcesses() As Process = getOpenInstances()
             Dim byCtr As Byte
             Dim siNonClosing As Short
 
             Try
-                For Each iaiProcess As Process In iaiProcesses
-                    iaiProcess.Kill()
+                For Each objProcess As Process In arrobjProcesses
+                    objProcess.Kill()
                 Next
 
                 ' Bis zu 100 Versuche, um zu prüfen, ob alle Prozesse geschlossen sind
@@ -152,8 +150,8 @@ Namespace tortefen.methodes
                     byCtr = byCtr + 1
 
                     siNonClosing = 0
-                    For Each iaiProcess As Process In iaiProcesses
-                        If iaiProcess.HasExited = False Then
+                    For Each objProcess As Process In arrobjProcesses
+                        If objProcess.HasExited = False Then
                             siNonClosing = siNonClosing + 1
                         End If
                     Next

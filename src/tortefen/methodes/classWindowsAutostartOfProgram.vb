@@ -1,7 +1,5 @@
-Imports daldatro.tortefen.config
 Imports daldatro.tortefen.settings
 Imports daldatro.library.filesystem
-Imports RegHelper
 Imports MSjogren.Samples.ShellLink.VB
 Imports Microsoft.Win32
 Imports daldatro.library.windows
