@@ -94,16 +94,12 @@ Public Class classFilesInUserProfileHandler
         End If
 
     End Sub
-    ''' <summary>
-    ''' These functions have no As clause, so they return Object. Callers that need a String depend
-    ''' on implicit conversion.
-    ''' </summary>
-    Public Shared Function getDaldaTroLocalDataPath()
+    Public Shared Function getDaldaTroLocalDataPath() As String
         ' The inner call with True is the one the folder name is appended to. The outer call with
         ' False gives the returned form.
         Return classPath.normalizePathInWindowsStyle(classPath.normalizePathInWindowsStyle(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), True) & "daldatro", False)
     End Function
-    Public Shared Function getApplicationLocalDataPath()
+    Public Shared Function getApplicationLocalDataPath() As String
         Return classPath.normalizePathInWindowsStyle(classPath.normalizePathInWindowsStyle(getDaldaTroLocalDataPath, True) & classBaseData.ProgName, False)
     End Function
     ''' <summary>
@@ -114,7 +110,7 @@ Public Class classFilesInUserProfileHandler
     ''' C:\Users\&lt;user&gt;\Prog\transferData.dat, and C:\Prog gives
     ''' C:\Prog\&lt;user&gt;_transferData.dat.
     ''' </summary>
-    Public Shared Function getFilePositionOfTransferData()
+    Public Shared Function getFilePositionOfTransferData() As String
         Dim sPathOfFile As String
 
         sPathOfFile = classRegistryHandler.InstallDirectory()
@@ -130,7 +126,7 @@ Public Class classFilesInUserProfileHandler
     ''' Uses the same path rule as transfer data. Keep the two functions in step so both files sit
     ''' side by side.
     ''' </summary>
-    Public Shared Function getFilePositionOfActiveHierarchy()
+    Public Shared Function getFilePositionOfActiveHierarchy() As String
         Dim sPathOfFile As String
 
         sPathOfFile = classRegistryHandler.InstallDirectory()

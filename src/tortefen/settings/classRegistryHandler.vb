@@ -332,7 +332,7 @@ Namespace tortefen.settings
             Dim strRegKey As String
             Dim strRegValue As String
             Dim byVariation As Byte
-            Dim ArrSubKeys() As String
+            Dim arrsSubKeys() As String
 
             ' 1. Zunächst die Daten von den untersten Ebenen hierarchisch aufwärts löschen
 
@@ -341,7 +341,7 @@ Namespace tortefen.settings
             strRegKey = constSoftwarePathUser & "\" & classBaseData.ProgName & _
                         "\" & constPathInternalLog
 
-            If Existskey(strRegKey) Then
+            If existsKey(strRegKey) Then
                 deleteKey(strRegKey)
             End If
 
@@ -361,13 +361,13 @@ Namespace tortefen.settings
                 End Select
 
                 If strRegValue <> "" Then
-                    If Existsvalue(strRegKey, strRegValue) Then
+                    If existsValue(strRegKey, strRegValue) Then
                         deleteValue(strRegKey, strRegValue)
                     End If
                 End If
             Next byVariation
 
-            If Existskey(strRegKey) Then
+            If existsKey(strRegKey) Then
                 deleteKey(strRegKey)
             End If
 
@@ -391,13 +391,13 @@ Namespace tortefen.settings
                 End Select
 
                 If strRegValue <> "" Then
-                    If Existsvalue(strRegKey, strRegValue) Then
+                    If existsValue(strRegKey, strRegValue) Then
                         deleteValue(strRegKey, strRegValue)
                     End If
                 End If
             Next byVariation
 
-            If Existskey(strRegKey) Then
+            If existsKey(strRegKey) Then
                 deleteKey(strRegKey)
             End If
 
@@ -413,13 +413,13 @@ Namespace tortefen.settings
                 End If
 
                 If strRegValue <> "" Then
-                    If Existsvalue(strRegKey, strRegValue) Then
+                    If existsValue(strRegKey, strRegValue) Then
                         deleteValue(strRegKey, strRegValue)
                     End If
                 End If
             Next byVariation
 
-            If Existskey(strRegKey) Then
+            If existsKey(strRegKey) Then
                 deleteKey(strRegKey)
             End If
 
@@ -446,13 +446,13 @@ Namespace tortefen.settings
 
 
                 If strRegValue <> "" Then
-                    If Existsvalue(strRegKey, strRegValue) Then
+                    If existsValue(strRegKey, strRegValue) Then
                         deleteValue(strRegKey, strRegValue)
                     End If
                 End If
             Next byVariation
 
-            If Existskey(strRegKey) Then
+            If existsKey(strRegKey) Then
                 deleteKey(strRegKey)
             End If
 
@@ -473,13 +473,13 @@ Namespace tortefen.settings
 
 
                 If strRegValue <> "" Then
-                    If Existsvalue(strRegKey, strRegValue) Then
+                    If existsValue(strRegKey, strRegValue) Then
                         deleteValue(strRegKey, strRegValue)
                     End If
                 End If
             Next byVariation
 
-            If Existskey(strRegKey) Then
+            If existsKey(strRegKey) Then
                 deleteKey(strRegKey)
             End If
 
@@ -489,10 +489,10 @@ Namespace tortefen.settings
 
             strRegKey = constSoftwarePathUser
 
-            ArrSubKeys = classRegistry.getSubkeyList(strRegKey)
+            arrsSubKeys = classRegistry.getSubKeyList(strRegKey)
 
-            If Not ArrSubKeys Is Nothing Then
-                If ArrSubKeys.Length = 0 Then
+            If Not arrsSubKeys Is Nothing Then
+                If arrsSubKeys.Length = 0 Then
                     classRegistry.deleteKey(strRegKey)
                 End If
             End If
@@ -557,12 +557,12 @@ Namespace tortefen.settings
         ''' <returns></returns>
         Public Shared Property ApplicationMode() As enumApplicationModes
             Get
-                Dim basAppMode As enumApplicationModes
+                Dim objApplicationMode As enumApplicationModes
                 Dim strValue As String
                 Dim strRegKey As String
                 Dim strRegValue As String
 
-                basAppMode = enumApplicationModes.appmRealMode
+                objApplicationMode = enumApplicationModes.appmRealMode
                 strRegKey = constSoftwarePathUser & "\" & classBaseData.ProgName
                 strRegValue = constPathApplicationMode
 
@@ -570,17 +570,17 @@ Namespace tortefen.settings
                     strValue = getStringValue(strRegKey, strRegValue)
 
                     If strValue = "normal" Then
-                        basAppMode = enumApplicationModes.appmNormal
+                        objApplicationMode = enumApplicationModes.appmNormal
                     ElseIf strValue = "realmode" Or strValue = "real" Then
-                        basAppMode = enumApplicationModes.appmRealMode
+                        objApplicationMode = enumApplicationModes.appmRealMode
                     ElseIf strValue = "testmode" Or strValue = "test" Then
-                        basAppMode = enumApplicationModes.appmTestMode
+                        objApplicationMode = enumApplicationModes.appmTestMode
                     End If
                 End If
 
-                Return basAppMode
+                Return objApplicationMode
             End Get
-            Set(ByVal basAppMode As enumApplicationModes)
+            Set(ByVal objApplicationMode As enumApplicationModes)
                 Dim strRegKey As String
                 Dim strRegValue As String
 
@@ -593,7 +593,7 @@ Namespace tortefen.settings
                     initializeProgramData(False)
                 End If
 
-                Select Case basAppMode
+                Select Case objApplicationMode
                     Case enumApplicationModes.appmNormal
                         strValue = "normal"
                         setStringValue(strRegKey, strRegValue, strValue)
@@ -630,12 +630,12 @@ Namespace tortefen.settings
         ''' <returns></returns>
         Public Shared Property DebugMode() As enumDebugModes
             Get
-                Dim basDM As enumDebugModes
+                Dim objDebugMode As enumDebugModes
                 Dim strValue As String
                 Dim strRegKey As String
                 Dim strRegValue As String
 
-                basDM = enumDebugModes.debmNone
+                objDebugMode = enumDebugModes.debmNone
                 strRegKey = constSoftwarePathUser & "\" & classBaseData.ProgName
                 strRegValue = constPathDebugMode
 
@@ -643,19 +643,19 @@ Namespace tortefen.settings
                     strValue = getStringValue(strRegKey, strRegValue)
 
                     If strValue = "none" Then
-                        basDM = enumDebugModes.debmNone
+                        objDebugMode = enumDebugModes.debmNone
                     ElseIf strValue = "normal" Then
-                        basDM = enumDebugModes.debmNormal
+                        objDebugMode = enumDebugModes.debmNormal
                     ElseIf strValue = "extended" Then
-                        basDM = enumDebugModes.debmExtended
+                        objDebugMode = enumDebugModes.debmExtended
                     ElseIf strValue = "complete" Then
-                        basDM = enumDebugModes.debmComplete
+                        objDebugMode = enumDebugModes.debmComplete
                     End If
                 End If
 
-                Return basDM
+                Return objDebugMode
             End Get
-            Set(ByVal basDM As enumDebugModes)
+            Set(ByVal objDebugMode As enumDebugModes)
                 Dim strRegKey As String
                 Dim strRegValue As String
 
@@ -668,7 +668,7 @@ Namespace tortefen.settings
                     initializeProgramData(False)
                 End If
 
-                Select Case basDM
+                Select Case objDebugMode
                     Case enumDebugModes.debmNone
                         strValue = "none"
                         setStringValue(strRegKey, strRegValue, strValue)
@@ -1181,12 +1181,12 @@ Namespace tortefen.settings
         ''' </summary>
         Public Shared ReadOnly Property TransferDate() As DateTime
             Get
-                Dim dtm As DateTime
+                Dim dtTransferDate As DateTime
                 Dim strTransferDate As String
                 Dim strRegKey As String
                 Dim strRegValue As String
 
-                dtm = New DateTime(0)
+                dtTransferDate = New DateTime(0)
 
                 strRegKey = constSoftwarePathUser & "\" & classBaseData.ProgName & _
                             "\" & constPathData
@@ -1198,13 +1198,13 @@ Namespace tortefen.settings
                     Dim cultInfo As New System.Globalization.CultureInfo("de-DE", True)
 
                     Try
-                        dtm = DateTime.ParseExact(strTransferDate, "R", cultInfo)
+                        dtTransferDate = DateTime.ParseExact(strTransferDate, "R", cultInfo)
                     Catch
-                        dtm = Nothing
+                        dtTransferDate = Nothing
                     End Try
                 End If
 
-                Return dtm
+                Return dtTransferDate
             End Get
         End Property
 
@@ -1258,24 +1258,24 @@ Namespace tortefen.settings
         Public Shared Function areTransferDataDefined() As Boolean
             Dim bDefined As Boolean = False
 
-            Dim dTDate As DateTime
-            Dim strTCode, strTDaten As String
+            Dim dtTransferDate As DateTime
+            Dim strTransferCode, strTransferData As String
 
-            dTDate = TransferDate
-            strTCode = TransferCode
-            strTDaten = ""
+            dtTransferDate = TransferDate
+            strTransferCode = TransferCode
+            strTransferData = ""
 
             If classFilesInUserProfileHandler.areTransferDataDefined Then
-                strTDaten = classFilesInUserProfileHandler.TransferData
+                strTransferData = classFilesInUserProfileHandler.TransferData
             End If
 
             ' Wenn alle nicht Leer sind und definiert so geben wir True zurück
-            If strTCode Is Nothing Or strTDaten Is Nothing Then
+            If strTransferCode Is Nothing Or strTransferData Is Nothing Then
                 ' Skip area
             Else
-                If dTDate <> New DateTime(0) _
-                And strTCode.Trim.Length > 0 _
-                And strTDaten.Trim.Length > 0 Then
+                If dtTransferDate <> New DateTime(0) _
+                And strTransferCode.Trim.Length > 0 _
+                And strTransferData.Trim.Length > 0 Then
                     bDefined = True
                 End If
             End If
@@ -1373,7 +1373,7 @@ Namespace tortefen.settings
             End If
 
             setStringValue(strRegKey, strRegValue, _
-                           CStr(classFilesInUserProfileHandler.getFilePositionOfTransferData))
+                           classFilesInUserProfileHandler.getFilePositionOfTransferData)
 
             classFilesInUserProfileHandler.setTransferData(sTransferData)
         End Sub
@@ -1443,7 +1443,7 @@ Namespace tortefen.settings
             End If
 
             ' Position der Hierarchiedaten in der Datei im Benutzerprofil ablegen
-            setStringValue(strRegKey, strRegValue, CStr(classFilesInUserProfileHandler.getFilePositionOfActiveHierarchy))
+            setStringValue(strRegKey, strRegValue, classFilesInUserProfileHandler.getFilePositionOfActiveHierarchy)
 
             classFilesInUserProfileHandler.setActiveHierarchy(sActiveHierarchy)
         End Sub
