@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 Option Infer Off
 
-Imports System.threading
+Imports System.Threading
 
 
 Namespace tortefen.dataloading
@@ -97,9 +97,9 @@ Public Class classClientDataLoader
     ''' frmBase.Invoke, which runs them directly when already on the form's thread.
     ''' </summary>
     Public Sub startSyncProcess(sUsername As String, sPassword As String)
-        Dim objClassClientDataLoaderWorker As New classWorker(frmBase, objApplicationMode, objDebugMode, bUseLogFile, sHostOfDataServer, arrushAvailableTransferPorts, objResponseStatusHandler)
+        Dim objClientDataLoaderWorker As New classWorker(frmBase, objApplicationMode, objDebugMode, bUseLogFile, sHostOfDataServer, arrushAvailableTransferPorts, objResponseStatusHandler)
 
-        objResult = objClassClientDataLoaderWorker.workingTask(sUsername, sPassword)
+        objResult = objClientDataLoaderWorker.workingTask(sUsername, sPassword)
         If objEvaluateResultHandler IsNot Nothing Then
             objEvaluateResultHandler.Invoke()
         End If
@@ -165,32 +165,32 @@ Public Class classClientDataLoader
             responseStatus("Verbinde mit dem Server ...")
             objDataLoadingClient.setConsoleAndLogMessage(library.application.enumDebugModes.debmNormal, 0, "Verbinde mit dem Server ...", 1, library.filesystem.classLogFile.enumLogFileLineStyles.lfltSimpleLine)
             iReturnCode = objDataLoadingClient.openConnection(sHostOfDataServer, arrushAvailableTransferPorts)
-            If iReturnCode = CShort(1) Then
+            If iReturnCode = 1 Then
                 objResult.Hostname = objDataLoadingClient.getUsedHostname
                 objResult.TCPport = objDataLoadingClient.getUsedTCPport
-            ElseIf iReturnCode = CShort(901) Or iReturnCode = CShort(902) Or iReturnCode = CShort(903) Then
+            ElseIf iReturnCode = 901 Or iReturnCode = 902 Or iReturnCode = 903 Then
                 objResult.ErrorCode = 901
                 objResult.Message = "ungültige Serveradresse bzw. Portangabe"
-            ElseIf iReturnCode = CShort(801) Then
+            ElseIf iReturnCode = 801 Then
                 objResult.ErrorCode = 902
                 objResult.Message = "Es konnte keine Verbindung zum Server hergestellt werden."
             End If
 
 
-            If iReturnCode = CShort(1) Then
+            If iReturnCode = 1 Then
                 responseStatus("Vereinbare die Verschlüsselung ...")
                 objDataLoadingClient.setConsoleAndLogMessage(library.application.enumDebugModes.debmExtended, 0, "Vereinbare die Verschlüsselung ...", 1, library.filesystem.classLogFile.enumLogFileLineStyles.lfltSimpleLine)
-                iReturnCode = CShort(objDataLoadingClient.negotiatingEncryptionKey)
+                iReturnCode = objDataLoadingClient.negotiatingEncryptionKey
             End If
 
 
-            If iReturnCode = CShort(1) Then
+            If iReturnCode = 1 Then
                 responseStatus("Rufe die Daten vom Server ab ...")
                 objDataLoadingClient.setConsoleAndLogMessage(library.application.enumDebugModes.debmExtended, 0, "Rufe die Daten vom Server ab ...", 1, library.filesystem.classLogFile.enumLogFileLineStyles.lfltSimpleLine)
-                iReturnCode = CShort(objDataLoadingClient.processGetData(sUsername, sPassword))
+                iReturnCode = objDataLoadingClient.processGetData(sUsername, sPassword)
                 ' TransferData is handed on as an XML string, so the caller needs no reference to
                 ' the client's data object.
-                If iReturnCode = CShort(1) Then
+                If iReturnCode = 1 Then
                     objResult.TransferDate = objDataLoadingClient.TransferDate
                     objResult.TransferCode = objDataLoadingClient.TransferCode
                     objResult.TransferData = objDataLoadingClient.TransferData.serializeToXMLstring
@@ -205,31 +205,31 @@ Public Class classClientDataLoader
 
             ' Any code not listed here keeps the ErrorCode and Message set above, or whatever the
             ' new result object holds.
-            If iReturnCode = CShort(1) Then
+            If iReturnCode = 1 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "Abholung der Daten vom Server erfolgreich beendet!"
-            ElseIf iReturnCode = CShort(911) Then
+            ElseIf iReturnCode = 911 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "Fehler beim Empfang der Nachricht"
-            ElseIf iReturnCode = CShort(912) Then
+            ElseIf iReturnCode = 912 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "Fehler beim Senden der Nachricht"
-            ElseIf iReturnCode = CShort(913) Then
+            ElseIf iReturnCode = 913 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "unverständliche/ungültige Nachricht empfangen"
-            ElseIf iReturnCode = CShort(921) Then
+            ElseIf iReturnCode = 921 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "kein gültiger Schlüssel verfügbar"
-            ElseIf iReturnCode = CShort(922) Then
+            ElseIf iReturnCode = 922 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "Client lehnt Schlüssel ab"
-            ElseIf iReturnCode = CShort(923) Then
+            ElseIf iReturnCode = 923 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "Schlüssel für diesen Client ungültig"
-            ElseIf iReturnCode = CShort(931) Then
+            ElseIf iReturnCode = 931 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "Abbruch, weil Verschlüsselung nicht aktiv ist"
-            ElseIf iReturnCode = CShort(941) Then
+            ElseIf iReturnCode = 941 Then
                 objResult.ErrorCode = iReturnCode
                 objResult.Message = "Ihre Logindaten sind ungültig"
             End If

@@ -623,13 +623,11 @@ Namespace tortefen.dataloading
                     objRecentUpdaterVersion = Nothing
                 End Sub
 
-                Public Sub New(ByVal objClientVersion As String, ByVal sServerVersion As String, _
+                Public Sub New(ByVal sClientVersion As String, ByVal sServerVersion As String, _
                                ByVal objRecentClientVersionOverall As classProgramVersion, _
                                ByVal objRecentClientVersionSecurity As classProgramVersion)
-                    ' The parameter named objClientVersion is a string here and goes through the
-                    ' sClientVersion setter. This overload does not assign the updater version,
-                    ' which stays Nothing.
-                    Me.sClientVersion = objClientVersion
+                    ' This overload does not assign the updater version, which stays Nothing.
+                    Me.sClientVersion = sClientVersion
                     Me.sServerVersion = sServerVersion
                     Me.objRecentClientVersionOverall = objRecentClientVersionOverall
                     Me.objRecentClientVersionSecurity = objRecentClientVersionSecurity
@@ -645,11 +643,11 @@ Namespace tortefen.dataloading
                     Me.objRecentClientVersionSecurity = objRecentClientVersionSecurity
                 End Sub
 
-                Public Sub New(ByVal objClientVersion As String, ByVal sServerVersion As String, _
+                Public Sub New(ByVal sClientVersion As String, ByVal sServerVersion As String, _
                                ByVal objRecentClientVersionOverall As classProgramVersion, _
                                ByVal objRecentClientVersionSecurity As classProgramVersion, _
                                ByVal objRecentUpdaterVersion As classProgramVersion)
-                    Me.sClientVersion = objClientVersion
+                    Me.sClientVersion = sClientVersion
                     Me.sServerVersion = sServerVersion
                     Me.objRecentClientVersionOverall = objRecentClientVersionOverall
                     Me.objRecentClientVersionSecurity = objRecentClientVersionSecurity
@@ -1875,11 +1873,11 @@ Namespace tortefen.dataloading
                 ''' The hex text is converted first, and the decimal overload does the rest.
                 ''' </summary>
                 Public Sub addPreselectedBrowser(ByVal sHexID As String, ByVal objBrowser As enumBrowserType)
-                    Dim iHexID As Integer
+                    Dim iDecID As Integer
 
-                    iHexID = classMath.convertHexIDtoDecIDwithChar(sHexID)
+                    iDecID = classMath.convertHexIDtoDecIDwithChar(sHexID)
 
-                    addPreselectedBrowser(iHexID, objBrowser)
+                    addPreselectedBrowser(iDecID, objBrowser)
                 End Sub
 
                 ''' <summary>
@@ -1893,22 +1891,22 @@ Namespace tortefen.dataloading
 
                         For i = 1 To arrobjEntries.Length
                             If arrobjEntries(i - 1).iDecID = iDecID Then
-                                Dim bId As Integer = i - 1
+                                Dim iIndex As Integer = i - 1
 
-                                If arrobjEntries.Length > bId Then
+                                If arrobjEntries.Length > iIndex Then
                                     ' The browser is appended through the setter, which parses the
                                     ' whole string again and drops duplicates, so adding the same
                                     ' browser twice keeps one copy. For an invalid entry the
                                     ' getter returns Nothing, so the browser becomes the whole
                                     ' value, and the getter keeps hiding it until the entry is
                                     ' valid.
-                                    If arrobjEntries(bId).sBrowserPreselection Is Nothing Then
-                                        arrobjEntries(bId).sBrowserPreselection = CStr(objBrowser)
+                                    If arrobjEntries(iIndex).sBrowserPreselection Is Nothing Then
+                                        arrobjEntries(iIndex).sBrowserPreselection = CStr(objBrowser)
                                     Else
-                                        If arrobjEntries(bId).sBrowserPreselection.Length = 0 Then
-                                            arrobjEntries(bId).sBrowserPreselection = CStr(objBrowser)
+                                        If arrobjEntries(iIndex).sBrowserPreselection.Length = 0 Then
+                                            arrobjEntries(iIndex).sBrowserPreselection = CStr(objBrowser)
                                         Else
-                                            arrobjEntries(bId).sBrowserPreselection &= ("+" & CStr(objBrowser))
+                                            arrobjEntries(iIndex).sBrowserPreselection &= ("+" & CStr(objBrowser))
                                         End If
                                     End If
                                 End If
@@ -1920,11 +1918,11 @@ Namespace tortefen.dataloading
                 End Sub
 
                 Public Function isBrowserPreselected(ByVal sHexID As String, ByVal objBrowser As enumBrowserType) As Boolean
-                    Dim iHexID As Integer
+                    Dim iDecID As Integer
 
-                    iHexID = classMath.convertHexIDtoDecIDwithChar(sHexID)
+                    iDecID = classMath.convertHexIDtoDecIDwithChar(sHexID)
 
-                    Return CBool(isBrowserPreselected(iHexID, objBrowser))
+                    Return isBrowserPreselected(iDecID, objBrowser)
                 End Function
 
                 ''' <summary>
@@ -1962,11 +1960,11 @@ Namespace tortefen.dataloading
                 End Function
 
                 Public Function getPreselectedBrowser(ByVal sHexID As String) As enumBrowserType()
-                    Dim iHexID As Integer
+                    Dim iDecID As Integer
 
-                    iHexID = classMath.convertHexIDtoDecIDwithChar(sHexID)
+                    iDecID = classMath.convertHexIDtoDecIDwithChar(sHexID)
 
-                    Return getPreselectedBrowser(iHexID)
+                    Return getPreselectedBrowser(iDecID)
                 End Function
 
                 ''' <summary>
