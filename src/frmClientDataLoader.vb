@@ -1,5 +1,6 @@
 Imports daldatro.tortefen.dataloading.classClientDataLoader
 Imports daldatro.tortefen.dataloading
+Imports daldatro.tortefen.settings
 Imports daldatro.library.winforms
 Imports daldatro.library.application
 Imports System.Threading
@@ -63,7 +64,7 @@ Public Class frmClientDataLoader
         classWinFormsHandling.setSystemColorsOnControls(Me)
     End Sub
 
-    Private Sub frmMailFormSupportSending_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmClientDataLoader_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Created on Shown rather than in the constructor, so the dialog is visible before loading
         ' starts.
         Me._objWorkingTask = New classClientDataLoader(Me, Me._objApplicationMode, Me._objDebugMode, Me._bUseLogFile, Me._sHostOfDataServer, Me._arrushAvailableTransferPorts, AddressOf evaluateResult, AddressOf Me.outputStatus)
@@ -101,9 +102,8 @@ Public Class frmClientDataLoader
             Me._objEvaluateResultHandler()
         End If
 
-        ' An ErrorCode of 1 means success and closes the form; any other value leaves it open
-        ' until OK is pressed.
-        If (Me._objResult.ErrorCode = 1) Then
+        ' Success closes the form; any other ErrorCode leaves it open until OK is pressed.
+        If (Me._objResult.ErrorCode = classDataEvaluation.enumInternalErrorCode.ieEverythingOK) Then
             'There is no error. Let's just close everythin and go on...
             Call closeMe()
         Else
@@ -134,8 +134,8 @@ Public Class frmClientDataLoader
 
     Private Sub hideOKbutton()
         If btnOK.InvokeRequired Then
-            Dim objShowOKbuttonHandler As New hideOKbuttonHandler(AddressOf Me.hideOKbutton)
-            btnOK.Invoke(objShowOKbuttonHandler)
+            Dim objHideOKbuttonHandler As New hideOKbuttonHandler(AddressOf Me.hideOKbutton)
+            btnOK.Invoke(objHideOKbuttonHandler)
         Else
             btnOK.Visible = False
         End If
