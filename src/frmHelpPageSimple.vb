@@ -1,9 +1,7 @@
-Imports Microsoft.Win32.Registry
 Imports daldatro.library
 Imports daldatro.library.winforms
 Imports daldatro.tortefen.settings.classBaseData
 Imports daldatro.tortefen.settings
-Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 
 
@@ -35,7 +33,7 @@ Public Class frmHelpPageSimple
         End If
     End Sub
 
-    Private Sub frmHelpPortSelection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmHelpPageSimple_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         classWinFormsHandling.setSystemColorsOnControls(Me)
         Me.setWindowCaption()
         Me.initControls()
@@ -95,26 +93,13 @@ Public Class frmHelpPageSimple
     ' Print the text lines on sub level?
     '
     Private Sub llbPrinting_LinkClicked(ByVal sender As System.Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles llbPrinting.LinkClicked
-        Dim sLicenceText As String = ""
-
-        If Me.iContentType = enumHelpPageContents.hpcPortSelection Then
-            sLicenceText = sLicenceText & vbCrLf
-            sLicenceText = sLicenceText & Me.lbTitle.Text & vbCrLf & vbCrLf
-            sLicenceText = sLicenceText & vbCrLf
-            sLicenceText = sLicenceText & Me.lbLineA.Text & vbCrLf & vbCrLf
-            sLicenceText = sLicenceText & Me.lbLineB.Text & vbCrLf & vbCrLf
-            sLicenceText = sLicenceText & Me.lbLineC.Text & vbCrLf & vbCrLf
-            sLicenceText = sLicenceText & Me.lbLineD.Text & vbCrLf & vbCrLf
-            sLicenceText = sLicenceText & Me.lbLineE.Text & vbCrLf & Me.lbLineF.Text
-        End If
-
         Dim objDoc As New classTextDocument(Me)
         ' A new document and handler are built on each click, so each print reads the current
         ' label texts.
         AddHandler objDoc.PrintPage, New PrintPageEventHandler(AddressOf objDoc.doPagePrinting)
 
         Dim objPrintDlg As New PrintDialog
-        objPrintDlg.Document = CType(objDoc, PrintDocument)
+        objPrintDlg.Document = objDoc
         ' Nothing prints when the print dialog is cancelled.
         If objPrintDlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             objPrintDlg.Document.Print()
