@@ -230,7 +230,6 @@ Partial Class frmBaseDialog
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
     Friend WithEvents tbllpBaseForm As TableLayoutPanel
     Friend WithEvents btnDialogNextStep As Button
     Friend WithEvents btnDialogCancel As Button

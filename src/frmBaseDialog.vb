@@ -37,7 +37,7 @@ Public Class frmBaseDialog
         ' Every main button lands here. An override must return True for each button it handles,
         ' or error 9901 is raised.
         If Not doClickOnDialogMainButton(CType(objSender, Button)) Then
-            Err.Raise(9901, "btnDialogStepChange_Click", "button undefined")
+            Err.Raise(9901, "btnDialogMainButton_Click", "button undefined")
         End If
     End Sub
     Protected Overridable Function doClickOnDialogMainButton(btnSender As Button) As Boolean

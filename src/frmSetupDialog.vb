@@ -82,13 +82,13 @@ Public Class frmSetupDialog
         Me.chkbxOptionalSelection.Checked = False
 
         'fill the selection for the port to use with data from settings
-        Dim P As UInt16
+        Dim ushPort As UInt16
         With cmbbxOptionalSelection
             .Items.Clear()
             ' The items are the UInt16 port values themselves; handleButtonClickOnInput2 reads the
             ' value back from this list by index.
-            For Each P In classConstantsHandler.ListOfAvailableTransferPortsOfDataServer
-                .Items.Add(P)
+            For Each ushPort In classConstantsHandler.ListOfAvailableTransferPortsOfDataServer
+                .Items.Add(ushPort)
             Next
         End With
     End Sub
@@ -922,18 +922,15 @@ Public Class frmSetupDialog
                                                                      Me.mtxtUserPassword.Text)
 
         'try to find a valid port for communication with dataserver
-        Dim bCancelExecution As Boolean
+        Dim bNoUsablePort As Boolean
 
-        ' The local bCancelExecution declared above shadows the field of the same name. Here it
-        ' only decides whether the loader form is shown, and it does not affect
-        ' executeInstallationStep1.
-        Dim lstPossiblePortValues() As UInt16 = Nothing
+        Dim arrushPossiblePortValues() As UInt16 = Nothing
 
-        lstPossiblePortValues = classDataEvaluation.getUsablePortlist()
+        arrushPossiblePortValues = classDataEvaluation.getUsablePortlist()
 
         ' When getUsablePortlist returns Nothing there is no port to offer; the loader is then
         ' neither created nor shown, and no loader of an earlier attempt is kept.
-        If (lstPossiblePortValues Is Nothing) Then
+        If (arrushPossiblePortValues Is Nothing) Then
             Me.frmClientDataLoader = Nothing
             MsgBox("Es war leider nicht möglich, einen verwendbaren Port auszumachen." & vbNewLine &
                    vbNewLine &
@@ -941,11 +938,11 @@ Public Class frmSetupDialog
                    MsgBoxStyle.Exclamation,
                    "FEHLER")
 
-            bCancelExecution = True
+            bNoUsablePort = True
         End If
 
         'spawn the progress form
-        If (bCancelExecution = False) Then
+        If (bNoUsablePort = False) Then
             ' The loader reads user ID and password back from classRegistryHandler, so setUserData
             ' above must run first. evaluateResult is handed over as the callback that stores the
             ' result.
@@ -953,7 +950,7 @@ Public Class frmSetupDialog
                                                              classRegistryHandler.DebugMode,
                                                              False,
                                                              classConstantsHandler.HostOfDataServer,
-                                                             lstPossiblePortValues,
+                                                             arrushPossiblePortValues,
                                                              classRegistryHandler.UserID,
                                                              classRegistryHandler.UserPassword,
                                                              AddressOf evaluateResult)
