@@ -122,7 +122,7 @@ Namespace tortefen.settings
         ''' <returns>Pfad, beginnend ab 'HKEY_CURRENT_USER'</returns>
         Public Shared ReadOnly Property SoftwarePathUser() As String
             Get
-                Return CType(constSoftwarePathUser, String)
+                Return constSoftwarePathUser
             End Get
         End Property
 
@@ -1329,7 +1329,7 @@ Namespace tortefen.settings
 
             ' Zeitpunkt als Zeichenkette im RFC1123-Format
             cultInfo = New System.Globalization.CultureInfo("de-DE", True)
-            strTimeStamp = CStr(dtTransferDate.ToString("R", cultInfo))
+            strTimeStamp = dtTransferDate.ToString("R", cultInfo)
 
             strRegKey = constSoftwarePathUser & "\" & classBaseData.ProgName & _
                         "\" & constPathData
@@ -1642,8 +1642,8 @@ Namespace tortefen.settings
             Get
                 Return OpacityInPercent / 100
             End Get
-            Set(ByVal dValue As Double)
-                OpacityInPercent = CByte(Math.Round(dValue * 100, 0))
+            Set(ByVal dblValue As Double)
+                OpacityInPercent = CByte(Math.Round(dblValue * 100, 0))
             End Set
         End Property
 
@@ -1655,11 +1655,11 @@ Namespace tortefen.settings
         ''' <returns>Wert zwischen 30 und 100</returns>
         Public Shared Property OpacityInPercent() As Byte
             Get
-                Dim bValue As Byte
+                Dim byValue As Byte
                 Dim strRegKey As String
                 Dim strRegValue As String
 
-                bValue = OpacityStandardValueInPercent
+                byValue = OpacityStandardValueInPercent
 
                 strRegKey = constSoftwarePathUser & "\" & classBaseData.ProgName & _
                             "\" & constPathRepresentation
@@ -1667,27 +1667,27 @@ Namespace tortefen.settings
 
                 If existsValue(strRegKey, strRegValue) Then
                     Try
-                        bValue = CType(getDWordValue(strRegKey, strRegValue), Byte)
+                        byValue = CType(getDWordValue(strRegKey, strRegValue), Byte)
                     Catch
                     End Try
                 End If
 
-                If bValue > OpacityMaximumInPercent Then
-                    bValue = OpacityMaximumInPercent
-                ElseIf bValue < OpacityMinimumInPercent Then
-                    bValue = OpacityMinimumInPercent
+                If byValue > OpacityMaximumInPercent Then
+                    byValue = OpacityMaximumInPercent
+                ElseIf byValue < OpacityMinimumInPercent Then
+                    byValue = OpacityMinimumInPercent
                 End If
 
-                Return bValue
+                Return byValue
             End Get
-            Set(ByVal bValue As Byte)
+            Set(ByVal byValue As Byte)
                 Dim strRegKey As String
                 Dim strRegValue As String
 
-                If bValue > constOpacityMaximumInPercent Then
-                    bValue = constOpacityMaximumInPercent
-                ElseIf bValue < constOpacityMinimumInPercent Then
-                    bValue = constOpacityMinimumInPercent
+                If byValue > constOpacityMaximumInPercent Then
+                    byValue = constOpacityMaximumInPercent
+                ElseIf byValue < constOpacityMinimumInPercent Then
+                    byValue = constOpacityMinimumInPercent
                 End If
 
                 strRegKey = constSoftwarePathUser & "\" & classBaseData.ProgName & _
@@ -1698,7 +1698,7 @@ Namespace tortefen.settings
                     initializeProgramData(False)
                 End If
 
-                setDWordValue(strRegKey, strRegValue, bValue)
+                setDWordValue(strRegKey, strRegValue, byValue)
             End Set
         End Property
 
@@ -1761,15 +1761,15 @@ Namespace tortefen.settings
         ''' <returns>Wert in Prozent</returns>
         Public Shared ReadOnly Property OpacityStandardValueInPercent() As Byte
             Get
-                Dim bValue As Byte = constOpacityStandardValueInPercent
+                Dim byValue As Byte = constOpacityStandardValueInPercent
 
-                If bValue > OpacityMaximumInPercent Then
-                    bValue = OpacityMinimumInPercent
-                ElseIf bValue < OpacityMinimumInPercent Then
-                    bValue = OpacityMinimumInPercent
+                If byValue > OpacityMaximumInPercent Then
+                    byValue = OpacityMinimumInPercent
+                ElseIf byValue < OpacityMinimumInPercent Then
+                    byValue = OpacityMinimumInPercent
                 End If
 
-                Return CByte(bValue)
+                Return byValue
             End Get
         End Property
 
